@@ -1,0 +1,3 @@
+Public Class AnIsoFCalB
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class AnIsoFCalc
+    Inherits System.Windows.Forms.Form
+End Class

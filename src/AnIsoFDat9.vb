@@ -1,0 +1,3 @@
+Public Class AnIsoFDat9
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class AnIsoFVol
+    Inherits System.Windows.Forms.Form
+End Class

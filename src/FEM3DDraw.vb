@@ -1,0 +1,3 @@
+Public Class FEM3DDraw
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FEM3Dat4
+    Inherits System.Windows.Forms.Form
+End Class

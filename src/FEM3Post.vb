@@ -1,0 +1,3 @@
+Public Class FEM3Post
+    Inherits System.Windows.Forms.Form
+End Class

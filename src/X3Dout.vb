@@ -1,0 +1,3 @@
+Public Class X3Dout
+    Inherits System.Windows.Forms.Form
+End Class
