@@ -1,3 +1,266 @@
+''' <summary>
+''' Post-processing of the result file Fy (DESIGN §5). KindPost picks the view: 1 contour of a
+''' chosen value, 2 deformed shape, 3 a copy of the file rounded to n significant digits, 4 the
+''' largest and smallest of each value with its node.
+''' </summary>
 Public Class FEM3Post
-    Inherits System.Windows.Forms.Form
+    Friend ResVal(,) As Single          '節点の解析結果（節点, 1～10: δX,δY,δZ,σX,σY,σZ,τXY,τYZ,τZX,ミーゼス応力）
+    Friend VmaxK(10), VminK(10) As Single   '各値の最大値・最小値
+    Friend NmaxK(10), NminK(10) As Integer  '最大値・最小値の節点番号
+    Dim ValName() As String = {"", "δX", "δY", "δZ", "σX", "σY", "σZ", "τXY", "τYZ", "τZX", "ミーゼス応力"}
+    ' 10 colours from blue (band 1, smallest) to red (band 10, largest)
+    Dim ColorTab() As Color = {Color.White, Color.FromArgb(0, 0, 255), Color.FromArgb(0, 90, 255),
+        Color.FromArgb(0, 170, 255), Color.FromArgb(0, 230, 230), Color.FromArgb(0, 220, 120),
+        Color.FromArgb(140, 230, 0), Color.FromArgb(240, 240, 0), Color.FromArgb(255, 170, 0),
+        Color.FromArgb(255, 90, 0), Color.FromArgb(255, 0, 0)}
+
+    ''' <summary>
+    ''' Reads a result file into ResVal. A file of another kind, or one whose node count is not the
+    ''' model's Npoint, is refused with a message and kh = -1.
+    ''' </summary>
+    Public Sub ResultFileIn(ByVal f As String, ByRef kh As Integer)
+        Dim i, j, npy As Integer
+        Dim sLine As String
+        Dim arrDatum As String()
+        kh = 0
+        Dim rFile As New IO.StreamReader(f)
+        sLine = rFile.ReadLine()
+        If sLine <> "プログラム名,AnIsoFEM解析結果" Then
+            MsgBox("本ソフトの解析結果ファイルとは違います！", MsgBoxStyle.OkOnly, "データエラー")
+            kh = -1
+            rFile.Close()
+            Exit Sub
+        End If
+        'タイトル
+        sLine = rFile.ReadLine()
+        '節点数・要素数
+        arrDatum = rFile.ReadLine().Split(","c)
+        npy = CInt(Val(arrDatum(1)))
+        If npy <> Npoint Then
+            MsgBox("解析結果の節点数（" & LTrim(Str(npy)) & "）が構造データの節点数（" & LTrim(Str(Npoint)) & "）と違います！" & Cr &
+                   "解析したデータファイルを読み込んでください。", MsgBoxStyle.OkOnly, "データエラー")
+            kh = -1
+            rFile.Close()
+            Exit Sub
+        End If
+        sLine = rFile.ReadLine()
+        ReDim ResVal(Npoint, 10)
+        '節点変位（見出し行の後に Npoint 行）
+        sLine = rFile.ReadLine()
+        For i = 1 To Npoint
+            arrDatum = rFile.ReadLine().Split(","c)
+            For j = 1 To 3
+                ResVal(i, j) = CSng(Val(arrDatum(j)))
+            Next j
+        Next i
+        '節点応力（見出し行の後に Npoint 行）
+        sLine = rFile.ReadLine()
+        For i = 1 To Npoint
+            arrDatum = rFile.ReadLine().Split(","c)
+            For j = 1 To 7
+                ResVal(i, j + 3) = CSng(Val(arrDatum(j)))
+            Next j
+        Next i
+        rFile.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Largest and smallest of each of the ten values, with the first node that holds it.
+    ''' </summary>
+    Public Sub KeyValueCalc()
+        Dim i, j As Integer
+        For j = 1 To 10
+            VmaxK(j) = ResVal(1, j) : NmaxK(j) = 1
+            VminK(j) = ResVal(1, j) : NminK(j) = 1
+            For i = 2 To Npoint
+                If ResVal(i, j) > VmaxK(j) Then
+                    VmaxK(j) = ResVal(i, j) : NmaxK(j) = i
+                End If
+                If ResVal(i, j) < VminK(j) Then
+                    VminK(j) = ResVal(i, j) : NminK(j) = i
+                End If
+            Next i
+        Next j
+    End Sub
+
+    ''' <summary>
+    ''' v rounded to n significant digits, halves away from zero: RoundDigit(-0.0123456, 3) gives
+    ''' -0.0123, RoundDigit(123456, 3) gives 123000.
+    ''' </summary>
+    Public Function RoundDigit(ByVal v As Double, ByVal n As Integer) As Double
+        Dim e As Integer
+        Dim p As Double
+        If v = 0 Then Return 0
+        '先頭桁の位
+        e = CInt(Math.Floor(Math.Log10(Math.Abs(v))))
+        If e >= n - 1 Then
+            p = 10 ^ (e - n + 1)
+            Return Math.Round(v / p, MidpointRounding.AwayFromZero) * p
+        Else
+            p = 10 ^ (n - 1 - e)
+            Return Math.Round(v * p, MidpointRounding.AwayFromZero) / p
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Copies the result file fin to fout line by line. On the node lines (from line 5, a node
+    ''' number in column 0) every value after the node number is rounded to n significant digits.
+    ''' </summary>
+    Public Sub ResultRound(ByVal fin As String, ByVal fout As String, ByVal n As Integer)
+        Dim i, j As Integer
+        Dim sLine As String
+        Dim arrDatum As String()
+        Dim rFile As New IO.StreamReader(fin)
+        Dim wFile As New IO.StreamWriter(fout)
+        i = 0
+        sLine = rFile.ReadLine()
+        Do While sLine IsNot Nothing
+            i = i + 1
+            arrDatum = sLine.Split(","c)
+            If i > 4 And IsNumeric(arrDatum(0)) Then
+                For j = 1 To arrDatum.Length - 1
+                    arrDatum(j) = LTrim(Str(RoundDigit(Val(arrDatum(j)), n)))
+                Next j
+                sLine = String.Join(",", arrDatum)
+            End If
+            wFile.WriteLine(sLine)
+            sLine = rFile.ReadLine()
+        Loop
+        rFile.Close()
+        wFile.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The colour band 1..10 of v in vmin..vmax, each band a tenth of the range; a value on a
+    ''' band edge goes to the upper band, vmax to band 10. A flat range gives band 1.
+    ''' </summary>
+    Public Function ColorBand(ByVal v As Single, ByVal vmin As Single, ByVal vmax As Single) As Integer
+        Dim k As Integer
+        If vmax <= vmin Then Return 1
+        k = Int((v - vmin) / (vmax - vmin) * 10) + 1
+        '面内の補間値は節点値の範囲を少し超えることがある
+        If k > 10 Then k = 10
+        If k < 1 Then k = 1
+        Return k
+    End Function
+
+    Private Sub KeyValueDisp()
+        '主要値の表示
+        Dim D As DataTable = New DataTable()
+        Dim r As DataRow
+        Dim j As Integer
+        D.Columns.Add("項目", GetType(String))
+        D.Columns.Add("最大値", GetType(String))
+        D.Columns.Add("最大値の節点", GetType(String))
+        D.Columns.Add("最小値", GetType(String))
+        D.Columns.Add("最小値の節点", GetType(String))
+        For j = 1 To 10
+            r = D.NewRow()
+            r(0) = ValName(j)
+            r(1) = Str(VmaxK(j))
+            r(2) = Str(NmaxK(j))
+            r(3) = Str(VminK(j))
+            r(4) = Str(NminK(j))
+            D.Rows.Add(r)
+        Next j
+        DataGrid1.DataSource = D
+    End Sub
+
+    Private Sub OpenFileDialog1_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
+        KfileOK = 1
+    End Sub
+
+    Private Sub SaveFileDialog1_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles SaveFileDialog1.FileOk
+        KfileOK = 1
+    End Sub
+
+    Private Sub FEM3Post_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim kh As Integer
+        Dim fyx As String
+        '***  解析結果ファイルの選択（Fy がなければ選ぶ）
+        fyx = Fy
+        If fyx = "" OrElse Not IO.File.Exists(fyx) Then
+            KfileOK = 0
+            OpenFileDialog1.Filter = "すべてのファイル(*.*)|*.*|解析結果ファイル(*.dat)|*.dat"
+            OpenFileDialog1.FilterIndex = 2
+            OpenFileDialog1.FileName = fyx
+            OpenFileDialog1.ShowDialog()
+            If KfileOK = 0 Then
+                Me.Close()
+                Exit Sub
+            End If
+            fyx = OpenFileDialog1.FileName
+        End If
+        '***  解析結果の読み込み
+        Try
+            ResultFileIn(fyx, kh)
+        Catch ex As Exception
+            MsgBox("解析結果ファイルを読み込めません！", MsgBoxStyle.OkOnly, "ファイルエラー")
+            kh = -1
+        End Try
+        If kh < 0 Then
+            Me.Close()
+            Exit Sub
+        End If
+        Fy = fyx
+        Label1.Text = "解析結果ファイル：" & Fy
+        '***  表示の選択
+        Label2.Visible = (KindPost = 1)
+        ComboBox1.Visible = (KindPost = 1)
+        Label3.Visible = (KindPost <= 2)
+        TextBox1.Visible = (KindPost <= 2)
+        Label4.Visible = (KindPost <= 2)
+        TextBox2.Visible = (KindPost <= 2)
+        Label5.Visible = (KindPost = 2)
+        TextBox3.Visible = (KindPost = 2)
+        Label6.Visible = (KindPost = 3)
+        TextBox4.Visible = (KindPost = 3)
+        Button1.Visible = (KindPost <= 3)
+        PictureBox1.Visible = (KindPost <= 2)
+        DataGrid1.Visible = (KindPost = 4)
+        Select Case KindPost
+            Case 1
+                Me.Text = "等高線図"
+            Case 2
+                Me.Text = "変位図"
+            Case 3
+                Me.Text = "解析結果の端数処理"
+                Button1.Text = "実行"
+                TextBox4.Text = "3"
+                Me.ClientSize = New Size(Math.Max(250, Label1.Right + 12), 210)
+            Case 4
+                Me.Text = "解析結果の主要値"
+                Call KeyValueCalc()
+                Call KeyValueDisp()
+                Me.ClientSize = New Size(Math.Max(DataGrid1.Right + 12, Label1.Right + 12), DataGrid1.Bottom + 12)
+        End Select
+    End Sub
+
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Dim n As Integer
+        Dim fyu As String = ""
+        If KindPost = 3 Then
+            '***  端数処理
+            n = CInt(Val(TextBox4.Text))
+            If n < 1 Then
+                MsgBox("有効桁数が間違っています！", MsgBoxStyle.OkOnly, "データエラー")
+                Exit Sub
+            End If
+            FileName(Fy, fyu)
+            KfileOK = 0
+            SaveFileDialog1.Filter = "すべてのファイル(*.*)|*.*|解析結果ファイル(*.dat)|*.dat"
+            SaveFileDialog1.FilterIndex = 2
+            SaveFileDialog1.FileName = fyu & "M.dat"
+            SaveFileDialog1.OverwritePrompt = True
+            SaveFileDialog1.ShowDialog()
+            If KfileOK = 0 Then Exit Sub
+            Call ResultRound(Fy, SaveFileDialog1.FileName, n)
+            MsgBox("有効桁数" & Str(n) & " 桁に丸めた解析結果を" & Cr & SaveFileDialog1.FileName & Cr & "に保存しました。", MsgBoxStyle.OkOnly, "端数処理終了")
+        End If
+    End Sub
+
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        '終了
+        Me.Close()
+    End Sub
 End Class
