@@ -1,0 +1,131 @@
+Public Class DataFileTests
+
+    ''' <summary>A model with every section of the data file non-empty and values Str would cut.</summary>
+    Private Sub FullModel()
+        Block(1, 1, 1, 0.1F, 206000.3F, 0.3F)
+        Title = "試験, モデル"
+        MDatSet2(1, 2)
+        Nmat = 2
+        SpecWeight(2) = 7.85E-05F : EJoung(2, 3) = 1.234567E+10F : Gshear(2, 1) = 0.1F : Rnyu(2, 2) = 1 / 3.0F
+        NumMat(1) = 2
+        NboundP = 2 : NboundS = 1 : Nforce = 1 : NforceA = 1 : Nsurf = 1 : Nspring = 1
+        ReDim NrestP(2), JdirectP(2, 3), VdirectP(2, 3), KBsurf(1, 2), JdirectS(1, 3), VdirectS(1, 3)
+        ReDim KPforce(1), Force(1, 3), XFA(1), YFA(1), ZFA(1), ForceA(1, 3), KPsurf(1, 2), Pnorm(1)
+        ReDim KPspring(1, 2), Cspring(1, 3), Fspring(1, 3)
+        NrestP(1) = 1 : JdirectP(1, 1) = 1 : NrestP(2) = 20 : JdirectP(2, 3) = 1 : VdirectP(2, 3) = -0.0001234F
+        KBsurf(1, 1) = 1 : KBsurf(1, 2) = 1 : JdirectS(1, 2) = 1 : VdirectS(1, 2) = 0.3F
+        KPforce(1) = 17 : Force(1, 3) = -1000.1F
+        XFA(1) = 0.05F : YFA(1) = 0.05F : ZFA(1) = 0.1F : ForceA(1, 1) = 2.2F
+        KPsurf(1, 1) = 1 : KPsurf(1, 2) = 2 : Pnorm(1) = 12.7F
+        KPspring(1, 1) = 5 : KPspring(1, 2) = 13 : Cspring(1, 1) = -123456.7F : Fspring(1, 1) = 0.7F
+        KindGrav = 1 : KindRevF = 2 : RevPS = 12.3F : AccGrav = 9.80665F
+        GravMulti(1) = 0.1F : GravMulti(2) = 0 : GravMulti(3) = -1
+    End Sub
+
+    <Fact>
+    Public Sub DataFileWrittenAndReadGivesTheSameModel()
+        Dim d = TempDir()
+        FullModel()
+        DfileOutU(Path.Combine(d, "a.dat"))
+        Block(2, 1, 1)
+        DfileInputU(Path.Combine(d, "a.dat"))
+        Assert.Equal("試験, モデル", Title)
+        Assert.Equal({20, 1, 2, 2, 1, 1, 1, 1, 1}, {Npoint, Nelem, Nmat, NboundP, NboundS, Nforce, NforceA, Nsurf, Nspring})
+        Assert.Equal({2, 1, 1, 1, 1}, {NboundPb, NboundSb, Nforceb, Nsurfb, Nspringb})
+        Assert.Equal(0.1F, Xdata(3))
+        Assert.Equal(1 / 3.0F, Rnyu(2, 2))
+        Assert.Equal(-123456.7F, Cspring(1, 1))
+        Assert.Equal(-0.0001234F, VdirectP(2, 3))
+        Assert.Equal(13, KPspring(1, 2))
+        DfileOutU(Path.Combine(d, "b.dat"))
+        Assert.Equal(File.ReadAllText(Path.Combine(d, "a.dat")), File.ReadAllText(Path.Combine(d, "b.dat")))
+    End Sub
+
+    <Fact>
+    Public Sub ForeignDataFileIsRefusedAndBrokenOneThrows()
+        Dim d = TempDir()
+        Dim f = Path.Combine(d, "x.dat")
+        Block(1, 1, 1)
+        File.WriteAllText(f, "プログラム名,AnIsoTherm" & vbCrLf & "要素の種類,0" & vbCrLf)
+        Using a As New MsgAnswer(DialogResult.OK)
+            DfileInputU(f)
+            Assert.Single(a.Texts)
+        End Using
+        Assert.Equal(20, Npoint)
+        Assert.Equal("test block", Title)
+
+        DfileOutU(f)
+        Dim lines = File.ReadAllLines(f)
+        File.WriteAllLines(f, lines.Take(lines.Length - 3))
+        Assert.ThrowsAny(Of Exception)(Sub() DfileInputU(f))
+    End Sub
+
+    <Fact>
+    Public Sub AnIsoThermFileIsConverted()
+        Dim d = TempDir()
+        Dim f = Path.Combine(d, "therm.dat")
+        Block(1, 1, 1)
+        Dim s As New List(Of String) From {"プログラム名,AnIsoTherm", "要素の種類,0", "熱モデル", "節点数,20", "要素数,1",
+            "材料数,1", "熱伝導率,1", "初期値データの有無,0", "要素データ,No.,材料番号,節点番号",
+            "1,1," & String.Join(",", Enumerable.Range(1, 10)), String.Join(",", Enumerable.Range(11, 10)), "節点座標,No.,X,Y,Z"}
+        For n = 1 To 20
+            s.Add(n & "," & Xdata(n) & "," & Ydata(n) & "," & Zdata(n) + 2)
+        Next
+        File.WriteAllLines(f, s)
+        Block(2, 1, 1)
+        Dim kh As Integer = 5
+        Using form As New AnalDat6
+            form.AnIsoThermFileInU(f, kh)
+        End Using
+        Assert.Equal(0, kh)
+        Assert.Equal("熱モデル", Title)
+        Assert.Equal({20, 1, 1, 0, 0}, {Npoint, Nelem, Nmat, NboundP, Nspring})
+        Assert.Equal(20, NNelem(1, 20))
+        Assert.Equal(3.0F, Zdata(20))
+        Assert.Equal(1, EJoung.GetUpperBound(0))
+        Dim fyu As String = ""
+        FileName(f, fyu)
+        Assert.Equal(Path.Combine(d, "therm"), fyu)
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesMoveToFrontWithoutDuplicatesSixKept()
+        DirOpen = TempDir()
+        For i = 0 To 6
+            UFileA(i) = ""
+        Next
+        For Each n In {"a", "b", "c", "d", "e", "f", "g", "c"}
+            UFileA(0) = n
+            UFileAddA()
+        Next
+        Assert.Equal({"c", "g", "f", "e", "d", "b"}, UFileA.Skip(1))
+        For i = 1 To 6
+            UFileA(i) = ""
+        Next
+        UseFileAIn()
+        Assert.Equal({"c", "g", "f", "e", "d", "b"}, UFileA.Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub MaterialsGrowKeepingTheOldOnes()
+        SpecWeight = Nothing : EJoung = Nothing : Gshear = Nothing : Rnyu = Nothing
+        MDatSet2(0, 1)
+        EJoung(1, 3) = 5 : Rnyu(1, 2) = 0.2F : SpecWeight(1) = 7
+        MDatSet2(1, 3)
+        Assert.Equal(3, Rnyu.GetUpperBound(0))
+        Assert.Equal({7.0F, 5.0F, 0.2F, 0.0F}, {SpecWeight(1), EJoung(1, 3), Rnyu(1, 2), EJoung(3, 3)})
+    End Sub
+
+    <Fact>
+    Public Sub UnsavedChangeIsAskedAbout()
+        Dim KRes As Integer
+        KdataChange = 1
+        Using a As New MsgAnswer(DialogResult.No)
+            DataStoreCheck(KRes)
+        End Using
+        Assert.Equal(7, KRes)
+        KdataChange = 0
+        DataStoreCheck(KRes)
+        Assert.Equal(0, KRes)
+    End Sub
+End Class
