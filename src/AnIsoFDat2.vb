@@ -1621,7 +1621,9 @@ ENTRY5:
     ''' </summary>
     Private Sub DataGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid1.KeyDown
         'キーが押されたとき
-        If (e.Modifiers And Keys.Control) = Keys.Control AndAlso e.KeyCode = Keys.V Then PasteTreat()
+        ' Mono starts a cell edit on Ctrl+V: the edit is cancelled before the paste, and the focus,
+        ' lost with the edit box, is given back to the grid.
+        If (e.Modifiers And Keys.Control) = Keys.Control AndAlso e.KeyCode = Keys.V Then DataGrid1.CancelEdit() : PasteTreat() : DataGrid1.Focus()
         KdataChange = 1
         Kchange = 1
     End Sub

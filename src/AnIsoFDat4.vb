@@ -204,7 +204,11 @@ Public Class AnIsoFDat4
     Private Sub DataGrid1_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGrid1.KeyDown
         If (e.Modifiers And Keys.Control) = Keys.Control AndAlso
         e.KeyCode = Keys.V Then
+            ' Mono starts a cell edit on Ctrl+V: the edit is cancelled before the paste, and the focus,
+            ' lost with the edit box, is given back to the grid.
+            DataGrid1.CancelEdit()
             PasteTreat()
+            DataGrid1.Focus()
         End If
         KdataChange = 1
     End Sub
