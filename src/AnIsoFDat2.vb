@@ -1403,11 +1403,15 @@ Public Class AnIsoFDat2
                 FDatStore()
                 Message = "荷重番号"
                 NBASE = Nforce
-            Case 5 '分布荷重
+            Case 5 '座標位置荷重
+                FADatStore()
+                Message = "荷重番号"
+                NBASE = NforceA
+            Case 6 '分布荷重
                 HDatStore()
                 Message = "荷重番号"
                 NBASE = Nsurf
-            Case 6 'スプリング
+            Case 7 'スプリング
                 SDatStore()
                 Message = "荷重番号"
                 NBASE = Nspring
@@ -1533,13 +1537,20 @@ Public Class AnIsoFDat2
                             Force(I, J) = Force(COPY, J)
                         Next J
                     Next I
+                ' The coordinates stay; only the force components are copied.
                 Case 5
+                    For I = NCOPY To KARI
+                        For J = 1 To Ndim
+                            ForceA(I, J) = ForceA(COPY, J)
+                        Next J
+                    Next I
+                Case 6
                     '分布荷重一括コピー
                     For I = NCOPY To KARI
                         KPsurf(I, 2) = KPsurf(COPY, 2)
                         Pnorm(I) = Pnorm(COPY)
                     Next I
-                Case 6
+                Case 7
                     For I = NCOPY To KARI
                         For J = 1 To 3
                             Cspring(I, J) = Cspring(COPY, J)
@@ -1579,9 +1590,12 @@ ENTRY5:
                 '節点力データ
                 FDatDisp()
             Case 5
+                '座標位置荷重データ
+                FADatDisp()
+            Case 6
                 '分布荷重データ
                 HDatDisp()
-            Case 6
+            Case 7
                 'スプリング支持データ
                 SDatDisp()
         End Select

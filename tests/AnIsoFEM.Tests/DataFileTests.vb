@@ -128,4 +128,67 @@ Public Class DataFileTests
         DataStoreCheck(KRes)
         Assert.Equal(0, KRes)
     End Sub
+
+    ''' <summary>
+    ''' Stages 5, 6 and 7 of AnIsoFDat2, each with 3 rows: 一括コピー copies row 1 onto rows 2..3.
+    ''' Spring 3 names the same node twice, so storing the springs warns once. The last stage
+    ''' leads to the materials form, its grid filled.
+    ''' </summary>
+    <Fact>
+    Public Sub BulkCopyCopiesTheRowsOfItsOwnStage()
+        Block(1, 1, 1)
+        Koption(2) = 0 : Koption(3) = 1
+        NforceA = 3 : Nsurf = 3 : Nspring = 3
+        ReDim XFA(3), YFA(3), ZFA(3), ForceA(3, 3), KPsurf(3, 2), Pnorm(3), KPspring(3, 2), Cspring(3, 3), Fspring(3, 3)
+        For i = 1 To 3
+            XFA(i) = i : KPsurf(i, 1) = 1 : KPsurf(i, 2) = i : KPspring(i, 1) = i : KPspring(i, 2) = 3
+        Next
+        ForceA(1, 2) = -5 : Pnorm(1) = 8 : Cspring(1, 3) = -100 : Fspring(1, 1) = 4
+        Using f As New AnIsoFDat2, a As New MsgAnswer(DialogResult.OK)
+            f.Show()
+            For stage = 5 To 7
+                f.Button1.PerformClick()
+                Assert.Equal(stage, KStage)
+                Using New InputAnswer("1", "2", "3", "-1")
+                    f.Button3.PerformClick()
+                End Using
+            Next
+            Assert.Single(a.Texts)
+            f.Button1.PerformClick()
+        End Using
+        Dim m = Application.OpenForms.OfType(Of AnIsoFDat4)().Single()
+        Assert.Equal("1000", Trim(m.DataGrid1.Item(1, 0).Value))
+        m.Close()
+        Assert.Equal({-5.0F, -5.0F, 1, 2, 3}, {ForceA(2, 2), ForceA(3, 2), XFA(1), XFA(2), XFA(3)})
+        Assert.Equal({8.0F, 8.0F, 1, 1, 1}, {Pnorm(2), Pnorm(3), KPsurf(1, 2), KPsurf(2, 2), KPsurf(3, 2)})
+        Assert.Equal({-100.0F, 4.0F, -100.0F, 4.0F, 2, 3}, {Cspring(2, 3), Fspring(2, 1), Cspring(3, 3), Fspring(3, 1), KPspring(2, 1), KPspring(3, 1)})
+    End Sub
+
+    ''' <summary>Answers Mono's InputBox forms (a plain Form with a TextBox), one text each.</summary>
+    Private Class InputAnswer
+        Implements IDisposable
+        Private ReadOnly Answers As Queue(Of String)
+        Private Answered As Form
+        Private WithEvents Tick As New Timer With {.Interval = 50}
+
+        Public Sub New(ParamArray answers As String())
+            Me.Answers = New Queue(Of String)(answers)
+            Tick.Start()
+        End Sub
+
+        Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f IsNot Answered AndAlso Answers.Count > 0 Then
+                    Answered = f
+                    f.Controls.OfType(Of TextBox)().First().Text = Answers.Dequeue()
+                    f.DialogResult = DialogResult.OK
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Tick.Stop()
+            Tick.Dispose()
+        End Sub
+    End Class
 End Class
