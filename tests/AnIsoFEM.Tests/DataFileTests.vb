@@ -149,7 +149,7 @@ Public Class DataFileTests
             For stage = 5 To 7
                 f.Button1.PerformClick()
                 Assert.Equal(stage, KStage)
-                Using New InputAnswer("1", "2", "3", "-1")
+                Using InputAnswer("1", "2", "3", "-1")
                     f.Button3.PerformClick()
                 End Using
             Next
@@ -164,31 +164,25 @@ Public Class DataFileTests
         Assert.Equal({-100.0F, 4.0F, -100.0F, 4.0F, 2, 3}, {Cspring(2, 3), Fspring(2, 1), Cspring(3, 3), Fspring(3, 1), KPspring(2, 1), KPspring(3, 1)})
     End Sub
 
-    ''' <summary>Answers Mono's InputBox forms (a plain Form with a TextBox), one text each.</summary>
-    Private Class InputAnswer
-        Implements IDisposable
-        Private ReadOnly Answers As Queue(Of String)
-        Private Answered As Form
-        Private WithEvents Tick As New Timer With {.Interval = 50}
-
-        Public Sub New(ParamArray answers As String())
-            Me.Answers = New Queue(Of String)(answers)
-            Tick.Start()
-        End Sub
-
-        Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f IsNot Answered AndAlso Answers.Count > 0 Then
-                    Answered = f
-                    f.Controls.OfType(Of TextBox)().First().Text = Answers.Dequeue()
-                    f.DialogResult = DialogResult.OK
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Tick.Stop()
-            Tick.Dispose()
-        End Sub
-    End Class
+    ''' <summary>
+    ''' A started timer that answers Mono's InputBox forms (a plain Form with a TextBox), one text
+    ''' each; dispose it when the call is done.
+    ''' </summary>
+    Private Function InputAnswer(ParamArray answers As String()) As Timer
+        Dim texts As New Queue(Of String)(answers)
+        Dim answered As Form = Nothing
+        Dim tick As New Timer With {.Interval = 50}
+        AddHandler tick.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f IsNot answered AndAlso texts.Count > 0 Then
+                        answered = f
+                        f.Controls.OfType(Of TextBox)().First().Text = texts.Dequeue()
+                        f.DialogResult = DialogResult.OK
+                    End If
+                Next
+            End Sub
+        tick.Start()
+        Return tick
+    End Function
 End Class
