@@ -150,7 +150,7 @@ Public Class GeometryTests
         End Using
         Assert.Equal(0, KRes)
         Dim faults As New List(Of Tuple(Of String, Action)) From {
-            Tuple.Create(Of String, Action)("要素 1 の節点番号 999 が範囲外", Sub() NNelem(1, 3) = 999),
+            Tuple.Create(Of String, Action)("要素 2 の節点番号 999 が範囲外", Sub() NNelem(2, 1) = 999),
             Tuple.Create(Of String, Action)("が重複", Sub() NNelem(1, 3) = NNelem(1, 1)),
             Tuple.Create(Of String, Action)("要素 2 の材料番号 2", Sub() NumMat(2) = 2),
             Tuple.Create(Of String, Action)("節点 33 はどの要素にも",
