@@ -74,9 +74,9 @@ Partial Class FEM3Post
         Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(12, 93)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(65, 12)
+        Me.Label3.Size = New System.Drawing.Size(77, 12)
         Me.Label3.TabIndex = 12
-        Me.Label3.Text = "水平角（度）"
+        Me.Label3.Text = "水平角度（度）"
         '
         'TextBox1
         '
@@ -90,9 +90,9 @@ Partial Class FEM3Post
         Me.Label4.AutoSize = True
         Me.Label4.Location = New System.Drawing.Point(12, 118)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(65, 12)
+        Me.Label4.Size = New System.Drawing.Size(77, 12)
         Me.Label4.TabIndex = 13
-        Me.Label4.Text = "垂直角（度）"
+        Me.Label4.Text = "垂直角度（度）"
         '
         'TextBox2
         '
@@ -165,13 +165,13 @@ Partial Class FEM3Post
         'DataGrid1
         '
         Me.DataGrid1.AllowUserToAddRows = False
-        Me.DataGrid1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
+        Me.DataGrid1.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.None
         Me.DataGrid1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGrid1.Location = New System.Drawing.Point(176, 30)
         Me.DataGrid1.Name = "DataGrid1"
         Me.DataGrid1.ReadOnly = True
         Me.DataGrid1.RowTemplate.Height = 21
-        Me.DataGrid1.Size = New System.Drawing.Size(480, 260)
+        Me.DataGrid1.Size = New System.Drawing.Size(580, 240)
         Me.DataGrid1.TabIndex = 7
         '
         'FEM3Post

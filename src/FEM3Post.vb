@@ -7,6 +7,12 @@ Public Class FEM3Post
     Friend ResVal(,) As Single          '節点の解析結果（節点, 1～10: δX,δY,δZ,σX,σY,σZ,τXY,τYZ,τZX,ミーゼス応力）
     Friend VmaxK(10), VminK(10) As Single   '各値の最大値・最小値
     Friend NmaxK(10), NminK(10) As Integer  '最大値・最小値の節点番号
+    Dim KindView As Integer         '表示の区分（開いたときのKindPost）
+    Dim KindVal As Integer          '等高線図の値（1～10）
+    Dim AngH, AngV As Single        '水平角度・垂直角度（度）
+    Dim DispMag As Single           '変位の倍率
+    Dim NNelemPost(,) As Integer    '解析結果を読んだときの要素データ
+    Const Ndiv As Integer = 4       '等高線図の面の分割数
     Dim ValName() As String = {"", "δX", "δY", "δZ", "σX", "σY", "σZ", "τXY", "τYZ", "τZX", "ミーゼス応力"}
     ' 10 colours from blue (band 1, smallest) to red (band 10, largest)
     Dim ColorTab() As Color = {Color.White, Color.FromArgb(0, 0, 255), Color.FromArgb(0, 90, 255),
@@ -164,6 +170,126 @@ Public Class FEM3Post
             D.Rows.Add(r)
         Next j
         DataGrid1.DataSource = D
+        DataGrid1.Width = DataGrid1.RowHeadersWidth + 3
+        For j = 0 To 4
+            DataGrid1.Columns(j).Width = If(j = 0, 100, If(j Mod 2 = 1, 120, 90))
+            DataGrid1.Width = DataGrid1.Width + DataGrid1.Columns(j).Width
+        Next j
+        DataGrid1.Height = DataGrid1.ColumnHeadersHeight + 10 * DataGrid1.RowTemplate.Height + 3
+    End Sub
+
+    ''' <summary>
+    ''' Fills outer face i (row of KfaceOut) cell by cell: Ndiv × Ndiv cells in (s, t), corners placed
+    ''' and the value at the centre taken through FEM3Dat6.ShapeFunc2D from the face's 8 nodes, each cell
+    ''' in the colour of its band; then the face's edge.
+    ''' </summary>
+    Private Sub ContourFace(ByVal g As Graphics, ByVal i As Integer, ByVal br() As SolidBrush)
+        Dim a, b, c, k As Integer
+        Dim s, t, v, xs, ys, zs, pz As Single
+        Dim nn(8) As Integer
+        Dim pt(3) As PointF
+        For k = 1 To 8
+            nn(k) = NNelem(KfaceOut(i, 1), FaceNode(KfaceOut(i, 2), k))
+        Next k
+        For a = 1 To Ndiv
+            For b = 1 To Ndiv
+                '小区分の4隅（反時計回り）と中心
+                For c = 0 To 4
+                    s = -1 + 2 * (a - 1 + If(c = 1 Or c = 2, 1, 0)) / Ndiv
+                    t = -1 + 2 * (b - 1 + If(c = 2 Or c = 3, 1, 0)) / Ndiv
+                    If c = 4 Then
+                        s = -1 + 2 * (a - 0.5) / Ndiv
+                        t = -1 + 2 * (b - 0.5) / Ndiv
+                    End If
+                    FEM3Dat6.ShapeFunc2D(s, t)
+                    xs = 0 : ys = 0 : zs = 0 : v = 0
+                    For k = 1 To 8
+                        xs = xs + Shape(k) * Xdata(nn(k))
+                        ys = ys + Shape(k) * Ydata(nn(k))
+                        zs = zs + Shape(k) * Zdata(nn(k))
+                        v = v + Shape(k) * ResVal(nn(k), KindVal)
+                    Next k
+                    If c < 4 Then
+                        ViewPoint(xs, ys, zs, pt(c).X, pt(c).Y, pz)
+                    End If
+                Next c
+                k = ColorBand(v, VminK(KindVal), VmaxK(KindVal))
+                g.FillPolygon(br(k), pt)
+                Using pn As New Pen(br(k).Color)
+                    g.DrawPolygon(pn, pt)
+                End Using
+            Next b
+        Next a
+        FaceDraw(g, i, Nothing, Pens.DimGray, Xdata, Ydata, Zdata)
+    End Sub
+
+    Private Sub ContourLegend(ByVal g As Graphics, ByVal x0 As Single, ByVal br() As SolidBrush)
+        '凡例（上が最大）
+        Dim k As Integer
+        Dim y As Single, dv As Single
+        dv = (VmaxK(KindVal) - VminK(KindVal)) / 10
+        g.DrawString(ValName(KindVal), Me.Font, Brushes.Black, x0, 10)
+        For k = 10 To 1 Step -1
+            y = 30 + 20 * (10 - k)
+            g.FillRectangle(br(k), x0, y, 18, 16)
+            g.DrawString(Str(RoundDigit(VminK(KindVal) + (k - 1) * dv, 3)) & " ～" & Str(RoundDigit(VminK(KindVal) + k * dv, 3)),
+                         Me.Font, Brushes.Black, x0 + 22, y + 2)
+        Next k
+    End Sub
+
+    ''' <summary>
+    ''' Contour (KindView 1): the outer faces from the farthest to the nearest with a legend at the
+    ''' right. Displacement (KindView 2): every outer face's edge undeformed in grey and deformed
+    ''' (node + DispMag × δ) in red, in a view fitted to the inner eight tenths of the picture so the
+    ''' deformed shape has room. Nothing is drawn once other data have been read.
+    ''' </summary>
+    Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
+        Dim i As Integer
+        Dim wid, hei As Integer
+        Dim Korder() As Integer = Nothing
+        Dim xd(), yd(), zd() As Single
+        wid = PictureBox1.ClientSize.Width
+        hei = PictureBox1.ClientSize.Height
+        If NNelem IsNot NNelemPost Or NfaceOut < 1 Or wid < 200 Or hei < 50 Then Exit Sub
+        e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        If KindView = 1 Then
+            '***  等高線図
+            Dim br(10) As SolidBrush
+            For i = 1 To 10
+                br(i) = New SolidBrush(ColorTab(i))
+            Next i
+            ViewSet(AngH, AngV, wid - 170, hei)
+            FaceOrder(Korder, Xdata, Ydata, Zdata)
+            For i = 1 To NfaceOut
+                ContourFace(e.Graphics, Korder(i), br)
+            Next i
+            ContourLegend(e.Graphics, wid - 165, br)
+            For i = 1 To 10
+                br(i).Dispose()
+            Next i
+        Else
+            '***  変位図
+            ReDim xd(Npoint), yd(Npoint), zd(Npoint)
+            For i = 1 To Npoint
+                xd(i) = Xdata(i) + DispMag * ResVal(i, 1)
+                yd(i) = Ydata(i) + DispMag * ResVal(i, 2)
+                zd(i) = Zdata(i) + DispMag * ResVal(i, 3)
+            Next i
+            ViewSet(AngH, AngV, CInt(0.8 * wid), CInt(0.8 * hei))
+            e.Graphics.TranslateTransform(0.1 * wid, 0.1 * hei)
+            For i = 1 To NfaceOut
+                FaceDraw(e.Graphics, i, Nothing, Pens.Silver, Xdata, Ydata, Zdata)
+            Next i
+            For i = 1 To NfaceOut
+                FaceDraw(e.Graphics, i, Nothing, Pens.Red, xd, yd, zd)
+            Next i
+        End If
+    End Sub
+
+    Private Sub ComboBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox1.SelectedIndexChanged
+        '等高線図の値の選択
+        KindVal = ComboBox1.SelectedIndex + 1
+        PictureBox1.Invalidate()
     End Sub
 
     Private Sub OpenFileDialog1_FileOk(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
@@ -175,7 +301,8 @@ Public Class FEM3Post
     End Sub
 
     Private Sub FEM3Post_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim kh As Integer
+        Dim kh, i As Integer
+        Dim umax As Double
         Dim fyx As String
         '***  解析結果ファイルの選択（Fy がなければ選ぶ）
         fyx = Fy
@@ -203,43 +330,70 @@ Public Class FEM3Post
             Exit Sub
         End If
         Fy = fyx
+        KindView = KindPost
+        NNelemPost = NNelem
         Label1.Text = "解析結果ファイル：" & Fy
         '***  表示の選択
-        Label2.Visible = (KindPost = 1)
-        ComboBox1.Visible = (KindPost = 1)
-        Label3.Visible = (KindPost <= 2)
-        TextBox1.Visible = (KindPost <= 2)
-        Label4.Visible = (KindPost <= 2)
-        TextBox2.Visible = (KindPost <= 2)
-        Label5.Visible = (KindPost = 2)
-        TextBox3.Visible = (KindPost = 2)
-        Label6.Visible = (KindPost = 3)
-        TextBox4.Visible = (KindPost = 3)
-        Button1.Visible = (KindPost <= 3)
-        PictureBox1.Visible = (KindPost <= 2)
-        DataGrid1.Visible = (KindPost = 4)
-        Select Case KindPost
+        Label2.Visible = (KindView = 1)
+        ComboBox1.Visible = (KindView = 1)
+        Label3.Visible = (KindView <= 2)
+        TextBox1.Visible = (KindView <= 2)
+        Label4.Visible = (KindView <= 2)
+        TextBox2.Visible = (KindView <= 2)
+        Label5.Visible = (KindView = 2)
+        TextBox3.Visible = (KindView = 2)
+        Label6.Visible = (KindView = 3)
+        TextBox4.Visible = (KindView = 3)
+        Button1.Visible = (KindView <= 3)
+        PictureBox1.Visible = (KindView <= 2)
+        DataGrid1.Visible = (KindView = 4)
+        If KindView <= 2 Then
+            '外郭面と初期角度（構造の作画と同じ）
+            Call Elem3DPrep()
+            Call KeyValueCalc()
+            AngH = 30
+            AngV = 20
+            TextBox1.Text = Str(AngH)
+            TextBox2.Text = Str(AngV)
+        End If
+        Select Case KindView
             Case 1
                 Me.Text = "等高線図"
+                For i = 1 To 10
+                    ComboBox1.Items.Add(ValName(i))
+                Next i
+                ComboBox1.SelectedIndex = 0
             Case 2
                 Me.Text = "変位図"
+                '最大変位が外郭寸法の1/10に見える倍率
+                For i = 1 To Npoint
+                    umax = Math.Max(umax, Math.Sqrt(ResVal(i, 1) ^ 2 + ResVal(i, 2) ^ 2 + ResVal(i, 3) ^ 2))
+                Next i
+                DispMag = 1
+                If umax > 0 Then DispMag = RoundDigit(0.1 * Rlenmax / umax, 3)
+                TextBox3.Text = Str(DispMag)
             Case 3
                 Me.Text = "解析結果の端数処理"
                 Button1.Text = "実行"
                 TextBox4.Text = "3"
-                Me.ClientSize = New Size(Math.Max(250, Label1.Right + 12), 210)
+                Button1.Top = TextBox4.Bottom + 16
+                Button2.Top = Button1.Top
+                Me.ClientSize = New Size(Math.Max(Button2.Right, Label1.Right) + 12, Button2.Bottom + 12)
             Case 4
                 Me.Text = "解析結果の主要値"
                 Call KeyValueCalc()
                 Call KeyValueDisp()
-                Me.ClientSize = New Size(Math.Max(DataGrid1.Right + 12, Label1.Right + 12), DataGrid1.Bottom + 12)
+                DataGrid1.Left = Label1.Left
+                Button2.Top = DataGrid1.Bottom + 12
+                Button2.Left = DataGrid1.Right - Button2.Width
+                Me.ClientSize = New Size(Math.Max(DataGrid1.Right, Label1.Right) + 12, Button2.Bottom + 12)
         End Select
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim n As Integer
         Dim fyu As String = ""
-        If KindPost = 3 Then
+        If KindView = 3 Then
             '***  端数処理
             n = CInt(Val(TextBox4.Text))
             If n < 1 Then
@@ -256,6 +410,12 @@ Public Class FEM3Post
             If KfileOK = 0 Then Exit Sub
             Call ResultRound(Fy, SaveFileDialog1.FileName, n)
             MsgBox("有効桁数" & Str(n) & " 桁に丸めた解析結果を" & Cr & SaveFileDialog1.FileName & Cr & "に保存しました。", MsgBoxStyle.OkOnly, "端数処理終了")
+        Else
+            '***  作画
+            AngH = Val(TextBox1.Text)
+            AngV = Val(TextBox2.Text)
+            DispMag = Val(TextBox3.Text)
+            PictureBox1.Invalidate()
         End If
     End Sub
 

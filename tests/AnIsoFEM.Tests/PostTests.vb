@@ -1,10 +1,10 @@
 Public Class PostTests
 
     ''' <summary>
-    ''' Writes a result file (DESIGN §5) for n nodes into folder d: value k (δX..ミーゼス) of node i
-    ''' is f × k × (i - 7), negated for odd k, so even values peak at node n and odd ones at node 1.
+    ''' Writes a result file (DESIGN §5) for n nodes into folder d, value k (δX..ミーゼス) of node i
+    ''' being v(i, k).
     ''' </summary>
-    Private Function WriteResult(d As String, n As Integer, f As Double) As String
+    Private Function WriteResult(d As String, n As Integer, v As Func(Of Integer, Integer, Double)) As String
         Dim file = Path.Combine(d, "beamR.dat")
         Dim w As New StreamWriter(file)
         w.WriteLine("プログラム名,AnIsoFEM解析結果")
@@ -16,7 +16,7 @@ Public Class PostTests
             If i = n + 1 Then w.WriteLine("節点応力,No.,σX,σY,σZ,τXY,τYZ,τZX,ミーゼス応力")
             Dim node = (i - 1) Mod n + 1, line = CStr(node)
             For k = If(i > n, 4, 1) To If(i > n, 10, 3)
-                line &= "," & Str(f * k * (node - 7) * If(k Mod 2 = 0, 1, -1))
+                line &= "," & Str(v(node, k))
             Next
             w.WriteLine(line)
         Next
@@ -24,10 +24,15 @@ Public Class PostTests
         Return file
     End Function
 
+    ''' <summary>f × k × (i - 7), negated for odd k: even values peak at the last node, odd ones at node 1.</summary>
+    Private Function Ramp(f As Double) As Func(Of Integer, Integer, Double)
+        Return Function(i, k) f * k * (i - 7) * If(k Mod 2 = 0, 1, -1)
+    End Function
+
     <Fact>
     Public Sub KeyValuesShowEachLargestAndSmallestWithItsNode()
         Block(1, 1, 1)
-        Fy = WriteResult(TempDir(), 20, 1)
+        Fy = WriteResult(TempDir(), 20, Ramp(1))
         KindPost = 4
         Using p As New FEM3Post
             p.Show()
@@ -44,12 +49,41 @@ Public Class PostTests
     End Sub
 
     <Fact>
+    Public Sub ContourGoesFromBlueToRedAndTheDeformedShapeStartsAtATenth()
+        Block(2, 1, 1)
+        Fy = WriteResult(TempDir(), Npoint, Function(i, k) Xdata(i))
+        KindPost = 1
+        Using p As New FEM3Post
+            p.Show()
+            Dim w = p.PictureBox1.Width, h = p.PictureBox1.Height, bmp As New Drawing.Bitmap(w, h)
+            p.PictureBox1.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, w, h))
+            Dim blue As New List(Of Integer), red As New List(Of Integer)
+            For x = 0 To w - 171
+                For y = 0 To h - 1
+                    Dim c = bmp.GetPixel(x, y).ToArgb()
+                    If c = Drawing.Color.Blue.ToArgb() Then blue.Add(x)
+                    If c = Drawing.Color.Red.ToArgb() Then red.Add(x)
+                Next
+            Next
+            'X = 0 の端が青、X = 2 の端が赤
+            Assert.True(blue.Count > 100 And red.Count > 100)
+            Assert.True(blue.Max() < red.Min())
+        End Using
+        KindPost = 2
+        Using p As New FEM3Post
+            p.Show()
+            '最大変位 √3 × 2 が外郭寸法 2 の 1/10 に見える倍率
+            Assert.Equal(0.0577, Val(p.TextBox3.Text), 6)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AResultOfAnotherModelOrKindIsRefusedWithAMessage()
         Dim d = TempDir()
         Block(2, 1, 1)
         Dim other = Path.Combine(d, "model.dat")
         File.WriteAllLines(other, {"プログラム名,AnIsoFEM", "要素の種類,0"})
-        For Each f In {WriteResult(d, 20, 1), other}
+        For Each f In {WriteResult(d, 20, Ramp(1)), other}
             Fy = f
             KindPost = 1
             Using a As New MsgAnswer(DialogResult.OK), p As New FEM3Post
@@ -64,7 +98,7 @@ Public Class PostTests
     Public Sub RoundedCopyKeepsTheLayoutWithValuesToNDigits()
         Block(1, 1, 1)
         Dim d = TempDir()
-        Dim fin = WriteResult(d, 20, 0.0123456789), fout = Path.Combine(d, "beamRM.dat")
+        Dim fin = WriteResult(d, 20, Ramp(0.0123456789)), fout = Path.Combine(d, "beamRM.dat")
         Dim kh As Integer
         Using p As New FEM3Post
             p.ResultRound(fin, fout, 3)
