@@ -71,7 +71,7 @@ Public Class FEM3Dat3
         End If
         BSDatSet2()
         KdataChange = 1
-        MsgBox(Str(Nfs) & " 面を拘束面に設定しました。" & Cr & "入力データファイルへの保存が必要です!", , "固定境界の一括設定終了")
+        MsgBox(LTrim(Str(Nfs)) & " 面を拘束面に設定しました。" & Cr & "入力データファイルへの保存が必要です!", , "固定境界の一括設定終了")
         Me.Close()
     End Sub
 

@@ -56,7 +56,7 @@ Public Class FEM3Dat4
         End If
         HDatSet2()
         KdataChange = 1
-        MsgBox(Str(Nfs) & " 面に表面分布荷重を設定しました。" & Cr & "入力データファイルへの保存が必要です!", , "表面分布荷重の一括設定終了")
+        MsgBox(LTrim(Str(Nfs)) & " 面に表面分布荷重を設定しました。" & Cr & "入力データファイルへの保存が必要です!", , "表面分布荷重の一括設定終了")
         Me.Close()
     End Sub
 
