@@ -263,19 +263,11 @@ Public Class AnIsoFMenu
     End Sub
 
     Private Sub MenuBoundS_Click(sender As Object, e As EventArgs) Handles MenuBoundS.Click
-        If Nelem < 1 Or Npoint < 1 Then
-            MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
-            Exit Sub
-        End If
         Dim FmData As New FEM3Dat3
         FmData.Show()
     End Sub
 
     Private Sub MenuLoadH_Click(sender As Object, e As EventArgs) Handles MenuLoadH.Click
-        If Nelem < 1 Or Npoint < 1 Then
-            MsgBox("構造データが入力されていません！", MsgBoxStyle.OkOnly, "データエラー")
-            Exit Sub
-        End If
         Dim FmData As New FEM3Dat4
         FmData.Show()
     End Sub

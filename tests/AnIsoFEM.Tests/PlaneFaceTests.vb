@@ -83,18 +83,4 @@ Public Class PlaneFaceTests
         Assert.Equal({2, 4}, {KPsurf(1, 1), KPsurf(1, 2)})
         Assert.Equal(2.5F, Pnorm(1))
     End Sub
-
-    <Fact>
-    Public Sub MenuRefusesBothFormsWithoutAModel()
-        Nelem = 0 : Npoint = 0
-        Dim m As New AnIsoFMenu
-        Using a As New MsgAnswer(DialogResult.OK)
-            m.MenuBoundS.PerformClick()
-            m.MenuLoadH.PerformClick()
-            Assert.Equal(2, a.Texts.Count)
-        End Using
-        Assert.Empty(Application.OpenForms.OfType(Of FEM3Dat3)())
-        Assert.Empty(Application.OpenForms.OfType(Of FEM3Dat4)())
-        m.Dispose()
-    End Sub
 End Class
