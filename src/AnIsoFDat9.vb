@@ -62,6 +62,8 @@ Public Class AnIsoFDat9
             kh = -1
             MsgBox("合成するデータファイルを読み込めません！", MsgBoxStyle.OkOnly, "ファイルエラー")
         End Try
+        '本ソフトのファイルでないときはメッセージを出して何も読まない（要素配列が元のまま）
+        If kh = 0 And NNelem Is NNelem0 Then kh = -1
         If kh < 0 Then
             '第2モデルを空にして第1モデルに戻す
             Npoint = 0 : Nelem = 0 : Nmat = 0 : NboundP = 0 : NboundS = 0
