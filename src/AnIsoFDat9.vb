@@ -32,7 +32,7 @@ Public Class AnIsoFDat9
     ''' the model is then the first one as it was.
     ''' </summary>
     Private Sub DataJoin(ByVal f As String, ByRef kh As Integer)
-        Dim i, j, n As Integer
+        Dim i, j, k, n As Integer
         Dim Eps As Single
         Dim NewNo(), NewEl() As Integer
         '第1モデルの保存（DfileInputUは配列を作り直すので元の配列はそのまま残る）
@@ -149,16 +149,35 @@ Public Class AnIsoFDat9
         AxisCheck(1, Nelem, Rlenmax, AxisMax, AxisMin, Xdata, Ydata, Zdata)
         EpsL = Rlenmax * 0.00001
         Eps = EpsL * EpsL
+        'X座標の順に並べ、X の差が EpsL 未満の節点どうしだけを調べる
+        Dim Kx(Npoint - 1), Kmin(Npoint) As Integer
+        Dim Xs(Npoint - 1), Dx, Dy, Dz As Single
+        For i = 1 To Npoint
+            Kx(i - 1) = i
+            Xs(i - 1) = Xdata(i)
+        Next i
+        Array.Sort(Xs, Kx)
+        For i = 0 To Npoint - 2
+            j = i + 1
+            Do While j < Npoint AndAlso Xs(j) - Xs(i) < EpsL
+                Dx = Xs(j) - Xs(i)
+                Dy = Ydata(Kx(j)) - Ydata(Kx(i))
+                Dz = Zdata(Kx(j)) - Zdata(Kx(i))
+                If Dx * Dx + Dy * Dy + Dz * Dz < Eps Then
+                    '大きい番号の節点に、近くにある最も小さい番号を記録
+                    n = Math.Max(Kx(i), Kx(j))
+                    k = Math.Min(Kx(i), Kx(j))
+                    If Kmin(n) = 0 Or k < Kmin(n) Then Kmin(n) = k
+                End If
+                j = j + 1
+            Loop
+        Next i
         ReDim NewNo(Npoint), NewEl(Nelem)
         n = 0
         For i = 1 To Npoint
-            For j = 1 To i - 1
-                If (Xdata(i) - Xdata(j)) ^ 2 + (Ydata(i) - Ydata(j)) ^ 2 + (Zdata(i) - Zdata(j)) ^ 2 < Eps Then
-                    NewNo(i) = NewNo(j)
-                    Exit For
-                End If
-            Next j
-            If NewNo(i) = 0 Then
+            If Kmin(i) > 0 Then
+                NewNo(i) = NewNo(Kmin(i))
+            Else
                 n = n + 1
                 NewNo(i) = n
             End If

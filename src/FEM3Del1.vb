@@ -139,6 +139,7 @@ Public Class FEM3Del1
         '設定
         Dim i, j, Ne1, Ne2, n, Npoint0 As Integer
         Dim Kuse(), NewNo(), NewEl() As Integer
+        Dim Msg As String
         Ne1 = Val(TextBox1.Text)
         Ne2 = Val(TextBox2.Text)
         If Ne1 < 1 Or Ne2 < Ne1 Or Ne2 > Nelem Then
@@ -172,7 +173,9 @@ Public Class FEM3Del1
         Npoint0 = Npoint
         ModelPack(NewNo, NewEl)
         KdataChange = 1
-        MsgBox("要素" & Str(Ne1) & " ～" & Str(Ne2) & " と節点" & Str(Npoint0 - Npoint) & " 個を削除しました。" & Cr &
+        Msg = "要素" & Str(Ne1)
+        If Ne2 > Ne1 Then Msg = Msg & " ～" & Str(Ne2)
+        MsgBox(Msg & " と節点" & Str(Npoint0 - Npoint) & " 個を削除しました。" & Cr &
                "要素数" & Str(Nelem) & "、節点数" & Str(Npoint) & Cr & "入力データファイルへの保存が必要です!", , "要素の削除終了")
         Me.Close()
     End Sub
