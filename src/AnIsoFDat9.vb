@@ -2,7 +2,8 @@
 ''' Joins a second data file to the model in memory: its nodes, elements, materials, conditions
 ''' and loads follow the first model's with their numbers shifted, then nodes of the joined model
 ''' closer than Rlenmax × 1E-05 are merged into the lower number and all nodes are numbered again
-''' without gaps. The title, load switches and Fm stay the first model's.
+''' without gaps. The title, load switches and Fm stay the first model's (the title and switches
+''' are the second's when there was no first model).
 ''' </summary>
 Public Class AnIsoFDat9
 
@@ -131,11 +132,15 @@ Public Class AnIsoFDat9
         Nsurf = Nsurf0 + Nsurf
         Nspring = Nspring0 + Nspring
         NboundPb = NboundP : NboundSb = NboundS : Nforceb = Nforce : Nsurfb = Nsurf : Nspringb = Nspring
-        Title = Title0 : Fm = Fm0 : Fy = Fy0 : KindElem = KindElem0
-        KindGrav = KindGrav0 : KindRevF = KindRevF0 : RevPS = RevPS0 : AccGrav = AccGrav0
-        For j = 1 To 3
-            GravMulti(j) = GravMulti0(j)
-        Next j
+        Fm = Fm0 : Fy = Fy0
+        'タイトルと荷重の区分は第1モデルのもの（第1モデルが空なら第2モデルのもの）
+        If Nelem0 > 0 Or kh < 0 Then
+            Title = Title0 : KindElem = KindElem0
+            KindGrav = KindGrav0 : KindRevF = KindRevF0 : RevPS = RevPS0 : AccGrav = AccGrav0
+            For j = 1 To 3
+                GravMulti(j) = GravMulti0(j)
+            Next j
+        End If
         If kh < 0 Then
             KdataChange = KdataChange0
             Exit Sub
