@@ -14,13 +14,7 @@ Public Class AnIsoFVol
         Dim ve As Double
         Dim aj(3, 3) As Double
         ReDim VolMat(Nmat), WeightMat(Nmat), NelemMat(Nmat)
-        Ngaus = 3
-        PosGaus(3) = 0.7745967
-        PosGaus(1) = -PosGaus(3)
-        PosGaus(2) = 0
-        WeightG(1) = 0.5555556
-        WeightG(3) = WeightG(1)
-        WeightG(2) = 0.8888889
+        GaussSet()
         For ie = 1 To Nelem
             '要素の体積 = Σ detJ × wi × wj × wk
             ve = 0
