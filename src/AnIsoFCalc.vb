@@ -17,11 +17,6 @@ Public Class AnIsoFCalc
     Dim Bmat(6, 60) As Double       'ひずみ－変位マトリックス
     Dim DetJ As Double              'ヤコビアン
     Dim Sigma(,) As Double          '節点応力（節点, 1～6:応力成分 7:ミーゼス応力）
-    ' 要素の各節点の要素座標 (r, s, t)
-    Dim RSTnode(,) As Single = {{0, 0, 0},
-        {-1, -1, -1}, {0, -1, -1}, {1, -1, -1}, {1, 0, -1}, {1, 1, -1}, {0, 1, -1}, {-1, 1, -1}, {-1, 0, -1},
-        {-1, -1, 0}, {1, -1, 0}, {1, 1, 0}, {-1, 1, 0},
-        {-1, -1, 1}, {0, -1, 1}, {1, -1, 1}, {1, 0, 1}, {1, 1, 1}, {0, 1, 1}, {-1, 1, 1}, {-1, 0, 1}}
 
     ''' <summary>
     ''' Runs the whole analysis on the model in AnIsoFCom and writes FileName(Fm) &amp; "R.dat".
@@ -556,7 +551,7 @@ Public Class AnIsoFCalc
         For ie = 1 To Nelem
             Call DmatSet(NumMat(ie))
             For k = 1 To 20
-                Call BmatSet(ie, RSTnode(k, 0), RSTnode(k, 1), RSTnode(k, 2))
+                Call BmatSet(ie, Rnode(k), Snode(k), Tnode(k))
                 For i = 1 To 6
                     Eps(i) = 0
                     For j = 1 To 60
