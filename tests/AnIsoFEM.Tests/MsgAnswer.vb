@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Answers the message boxes that a test's own call raises, so that nothing waits for a click.
 ''' Each box gets the next reply of the list (the last one repeats); its text is kept in Texts.
@@ -23,7 +21,7 @@ Public Class MsgAnswer
     Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                Texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                Texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 If Replies.Count > 0 Then Last = Replies.Dequeue()
                 f.DialogResult = Last
             End If
