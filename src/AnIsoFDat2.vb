@@ -798,9 +798,9 @@ Public Class AnIsoFDat2
             MsgBox("クリップボードのデータ形式が違います！", MsgBoxStyle.OkOnly, "データエラー")
             Exit Sub
         End If
-        ' Line feeds are removed and the text is split on carriage returns, so CRLF and bare CR
-        ' line ends both give one entry per pasted row.
-        TMP = Clipboard.GetText.Replace(vbLf, "").Split(ssplit)
+        ' Line ends become carriage returns and the text is split on them, so CRLF, bare CR and
+        ' bare LF (the line end of text copied under Mono) each give one entry per pasted row.
+        TMP = Clipboard.GetText.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(ssplit)
         JCOUNT = TMP.Length
         ' Text copied from a spreadsheet or from this grid ends with a line break, which leaves an
         ' empty last entry; it is dropped. Example: "1,2 CRLF 3,4 CRLF" splits into three entries

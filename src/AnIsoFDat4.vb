@@ -128,9 +128,9 @@ Public Class AnIsoFDat4
             Exit Sub
         End If
 
-        ' Line feeds are dropped and rows split on CR alone, so CRLF and CR-only text both work.
-        ' For example, "1\r\n2\r\n" becomes "1", "2", "".
-        TBLBuf = Clipboard.GetText.Replace(vbLf, "").Split(SCRFT)
+        ' Line ends become CR and rows are split on CR, so CRLF, CR-only and LF-only text (as copied
+        ' under Mono) all work. For example, "1\r\n2\n" becomes "1", "2", "".
+        TBLBuf = Clipboard.GetText.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).Split(SCRFT)
         r = TBLBuf.Length
         ' A trailing line break leaves an empty last entry, which is not counted as a row. Empty
         ' clipboard text gives r = 0 and nothing is pasted.
