@@ -175,6 +175,7 @@ Partial Class AnIsoFDat2
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
+        Me.KeyPreview = True
         Me.Name = "AnIsoFDat2"
         Me.Text = "AnIsoFDat2"
         CType(Me.DataGrid1, System.ComponentModel.ISupportInitialize).EndInit()

@@ -1635,11 +1635,21 @@ ENTRY5:
     ''' </summary>
     Private Sub DataGrid1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGrid1.KeyDown
         'キーが押されたとき
-        ' Mono starts a cell edit on Ctrl+V: the edit is cancelled before the paste, and the focus,
-        ' lost with the edit box, is given back to the grid.
-        If (e.Modifiers And Keys.Control) = Keys.Control AndAlso e.KeyCode = Keys.V Then DataGrid1.CancelEdit() : PasteTreat() : DataGrid1.Focus()
+        If (e.Modifiers And Keys.Control) = Keys.Control AndAlso e.KeyCode = Keys.V Then PasteTreat()
         KdataChange = 1
         Kchange = 1
+    End Sub
+
+    ''' <summary>
+    ''' The form sees keys first (KeyPreview): Ctrl+V on the grid goes to the grid's handler and no
+    ''' further, and neither does the release of V, since Mono's grid starts a cell edit on either.
+    ''' </summary>
+    Private Sub AnIsoFDat2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+        If ActiveControl Is DataGrid1 AndAlso e.Control AndAlso e.KeyCode = Keys.V Then DataGrid1_KeyDown(DataGrid1, e) : e.SuppressKeyPress = True
+    End Sub
+
+    Private Sub AnIsoFDat2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
+        If ActiveControl Is DataGrid1 AndAlso e.KeyCode = Keys.V AndAlso Not DataGrid1.IsCurrentCellInEditMode Then e.Handled = True
     End Sub
 
     ''' <summary>

@@ -158,6 +158,7 @@
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
+        Me.KeyPreview = True
         Me.Name = "AnIsoFDat4"
         Me.Text = "AnIsoFDat4"
         CType(Me.DataGrid1, System.ComponentModel.ISupportInitialize).EndInit()

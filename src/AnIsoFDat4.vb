@@ -204,13 +204,24 @@ Public Class AnIsoFDat4
     Private Sub DataGrid1_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGrid1.KeyDown
         If (e.Modifiers And Keys.Control) = Keys.Control AndAlso
         e.KeyCode = Keys.V Then
-            ' Mono starts a cell edit on Ctrl+V: the edit is cancelled before the paste, and the focus,
-            ' lost with the edit box, is given back to the grid.
-            DataGrid1.CancelEdit()
             PasteTreat()
-            DataGrid1.Focus()
         End If
         KdataChange = 1
+    End Sub
+
+    ' The form sees keys first (KeyPreview): Ctrl+V on the grid goes to the grid's handler and no
+    ' further, and neither does the release of V, since Mono's grid starts a cell edit on either.
+    Private Sub AnIsoFDat4_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+        If ActiveControl Is DataGrid1 AndAlso e.Control AndAlso e.KeyCode = Keys.V Then
+            DataGrid1_KeyDown(DataGrid1, e)
+            e.SuppressKeyPress = True
+        End If
+    End Sub
+
+    Private Sub AnIsoFDat4_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
+        If ActiveControl Is DataGrid1 AndAlso e.KeyCode = Keys.V AndAlso Not DataGrid1.IsCurrentCellInEditMode Then
+            e.Handled = True
+        End If
     End Sub
 
     Private Sub DataGrid1_MouseUp(sender As Object, e As MouseEventArgs) Handles DataGrid1.MouseUp

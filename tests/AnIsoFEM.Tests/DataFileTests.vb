@@ -165,6 +165,53 @@ Public Class DataFileTests
     End Sub
 
     ''' <summary>
+    ''' Ctrl+V, sent as a key press, pastes a copied block of two rows into the element grid of
+    ''' AnIsoFDat2 and into the material grid of AnIsoFDat4, marks the data changed and leaves no
+    ''' cell in edit.
+    ''' </summary>
+    <Fact>
+    Public Sub CtrlVPastesTheCopiedBlockIntoTheGrids()
+        Block(2, 1, 1)
+        Koption(2) = 1
+        Gshear(1, 2) = 500
+        Dim nodes = {NNelem(1, 1), NNelem(1, 2), NNelem(2, 1), NNelem(2, 2)}
+        Using f As New AnIsoFDat2
+            f.Show()
+            Dim g = f.DataGrid1
+            g.CurrentCell = g(2, 0)
+            g(3, 0).Selected = True : g(2, 1).Selected = True : g(3, 1).Selected = True
+            f.Button4.PerformClick()
+            g.CurrentCell = g(6, 0)
+            g.Focus()
+            PressCtrlV(f)
+            Assert.False(g.IsCurrentCellInEditMode)
+            Assert.Equal(nodes, {NNelem(1, 5), NNelem(1, 6), NNelem(2, 5), NNelem(2, 6)})
+            Assert.Equal(1, KdataChange)
+        End Using
+        Using m As New AnIsoFDat4
+            m.Show()
+            Dim g = m.DataGrid1
+            g.CurrentCell = g(1, 3)
+            g(1, 4).Selected = True
+            m.Button3.PerformClick()
+            g.CurrentCell = g(1, 0)
+            g.Focus()
+            PressCtrlV(m)
+            Assert.False(g.IsCurrentCellInEditMode)
+            Assert.Equal({g(1, 3).Value, g(1, 4).Value, " 1000"}, {g(1, 0).Value, g(1, 1).Value, g(1, 2).Value})
+        End Using
+    End Sub
+
+    ''' <summary>A real Ctrl+V key press (xdotool) on the form, and the messages it leads to.</summary>
+    Private Sub PressCtrlV(f As Form)
+        Process.Start("xdotool", "windowfocus --sync " & f.Handle.ToInt64() & " key ctrl+v").WaitForExit()
+        For i = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' A started timer that answers Mono's InputBox forms (a plain Form with a TextBox), one text
     ''' each; dispose it when the call is done.
     ''' </summary>
