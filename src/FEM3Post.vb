@@ -111,16 +111,16 @@ Public Class FEM3Post
     ''' <summary>
     ''' Copies the result file fin to fout line by line. On the node lines (from line 5, a node
     ''' number in column 0) every value after the node number is rounded to n significant digits.
+    ''' fin is read whole before fout is opened, so fout may be fin itself.
     ''' </summary>
     Public Sub ResultRound(ByVal fin As String, ByVal fout As String, ByVal n As Integer)
         Dim i, j As Integer
         Dim sLine As String
         Dim arrDatum As String()
-        Dim rFile As New IO.StreamReader(fin)
+        Dim sLines As String() = IO.File.ReadAllLines(fin)
         Dim wFile As New IO.StreamWriter(fout)
         i = 0
-        sLine = rFile.ReadLine()
-        Do While sLine IsNot Nothing
+        For Each sLine In sLines
             i = i + 1
             arrDatum = sLine.Split(","c)
             If i > 4 And IsNumeric(arrDatum(0)) Then
@@ -130,9 +130,7 @@ Public Class FEM3Post
                 sLine = String.Join(",", arrDatum)
             End If
             wFile.WriteLine(sLine)
-            sLine = rFile.ReadLine()
-        Loop
-        rFile.Close()
+        Next
         wFile.Close()
     End Sub
 

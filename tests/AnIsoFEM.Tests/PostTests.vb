@@ -112,6 +112,8 @@ Public Class PostTests
             Assert.Equal(0.0741F, p.ResVal(1, 1))
             Assert.Equal(-0.16F, p.ResVal(20, 1))
             Assert.Equal(1.6F, p.ResVal(20, 10))
+            p.ResultRound(fin, fin, 3)
+            Assert.Equal(b, File.ReadAllLines(fin))
         End Using
     End Sub
 
