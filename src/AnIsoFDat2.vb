@@ -1462,9 +1462,9 @@ Public Class AnIsoFDat2
             'コピー元の入力
             Try
                 YZ = InputBox(Mess0, "一括コピー")
-                ' An empty answer leaves at once and skips the redisplay; copies already made stay
-                ' in the arrays.
-                If YZ = "" Then Exit Sub
+                ' An empty answer, which includes Cancel, ends the loop as -1 does, so the grid is
+                ' redrawn with the copies made so far.
+                If YZ = "" Then Exit Do
                 COPY = CInt(Val(YZ))
             Catch
                 Exit Do
@@ -1474,7 +1474,7 @@ Public Class AnIsoFDat2
             Mess0 = "次に、コピー先の開始" & Message & "を入力してください。"
             Try
                 YZ = InputBox(Mess0, "一括コピー")
-                If YZ = "" Then Exit Sub
+                If YZ = "" Then Exit Do
                 NCOPY = CInt(Val(YZ))
             Catch
                 Exit Do
@@ -1482,7 +1482,7 @@ Public Class AnIsoFDat2
             Mess0 = "最後に、コピー先の終了" & Message & "を入力してください。"
             Try
                 YZ = InputBox(Mess0, "一括コピー")
-                If YZ = "" Then Exit Sub
+                If YZ = "" Then Exit Do
                 KARI = CInt(Val(YZ))
             Catch
                 Exit Do

@@ -130,9 +130,10 @@ Public Class DataFileTests
     End Sub
 
     ''' <summary>
-    ''' Stages 5, 6 and 7 of AnIsoFDat2, each with 3 rows: 一括コピー copies row 1 onto rows 2..3.
-    ''' Spring 3 names the same node twice, so storing the springs warns once. The last stage
-    ''' leads to the materials form, its grid filled.
+    ''' Stages 5, 6 and 7 of AnIsoFDat2, each with 3 rows: 一括コピー copies row 1 onto rows 2..3,
+    ''' ended by -1 or, for the springs, by Cancel, which shows the copies too. Spring 3 names the
+    ''' same node twice, so storing the springs warns once. The last stage leads to the materials
+    ''' form, its grid filled.
     ''' </summary>
     <Fact>
     Public Sub BulkCopyCopiesTheRowsOfItsOwnStage()
@@ -149,10 +150,11 @@ Public Class DataFileTests
             For stage = 5 To 7
                 f.Button1.PerformClick()
                 Assert.Equal(stage, KStage)
-                Using InputAnswer("1", "2", "3", "-1")
+                Using InputAnswer("1", "2", "3", If(stage = 7, "", "-1"))
                     f.Button3.PerformClick()
                 End Using
             Next
+            Assert.Equal("-100", Trim(f.DataGrid1.Item(7, 2).Value))
             Assert.Single(a.Texts)
             f.Button1.PerformClick()
         End Using
