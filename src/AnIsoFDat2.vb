@@ -817,8 +817,10 @@ Public Class AnIsoFDat2
         ' always refused.
         KStageP = KStage + 1 'ペーストしたときのKStageを確保
         ' Each stage first stores the grid into its arrays. The paste therefore starts from the
-        ' latest typed values, and rows flagged for removal are already gone. ROW is taken after
-        ' that store and is the last 0-based grid row that can receive data.
+        ' latest typed values, and rows flagged for removal are already gone. Stages that can
+        ' remove rows then redraw the grid, so the undo buffer and the spring paste, which read the
+        ' grid, see the rows that remain. ROW is taken after that store and is the last 0-based
+        ' grid row that can receive data.
         Select Case KStage
             Case 0
                 EDatStore()
@@ -832,26 +834,32 @@ Public Class AnIsoFDat2
                 ItemX = 3
             Case 2
                 BDatStore()
+                BDatDisp()
                 ROW = NboundP - 1
                 ItemX = 2 * Ndim + 1
             Case 3
                 BSDatStore()
+                BSDatDisp()
                 ROW = NboundS - 1
                 ItemX = 2 * Ndim + 2
             Case 4
                 FDatStore()
+                FDatDisp()
                 ROW = Nforce - 1
                 ItemX = Ndim + 1
             Case 5
                 FADatStore()
+                FADatDisp()
                 ROW = NforceA - 1
                 ItemX = Ndim + 3
             Case 6
                 HDatStore()
+                HDatDisp()
                 ROW = Nsurf - 1
                 ItemX = 3
             Case 7
                 SDatStore()
+                SDatDisp()
                 ROW = Nspring - 1
                 ItemX = 2 * Ndim + 2
         End Select

@@ -204,6 +204,46 @@ Public Class DataFileTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A paste while a row is flagged for removal (-1) first closes the grid up: the undo of a paste
+    ''' among the nodal loads gives back the two loads left, and a spring pasted by Ctrl+V keeps the
+    ''' spring after it.
+    ''' </summary>
+    <Fact>
+    Public Sub PasteAfterARowIsFlaggedWorksOnTheRowsLeft()
+        Block(1, 1, 1)
+        Koption(2) = 0 : Koption(3) = 0
+        Nforce = 3 : Nspring = 3
+        ReDim KPforce(3), Force(3, 3), KPspring(3, 2), Cspring(3, 3), Fspring(3, 3)
+        For i = 1 To 3
+            KPforce(i) = i + 4 : Force(i, 3) = -i : KPspring(i, 1) = i + 1
+        Next
+        Using f As New AnIsoFDat2, a As New MsgAnswer(DialogResult.OK)
+            f.Show()
+            Dim g = f.DataGrid1
+            f.Button1.PerformClick()
+            g(1, 0).Value = "-1"
+            Clipboard.SetText("-9")
+            g.CurrentCell = g(4, 0)
+            f.Button5.PerformClick()
+            Assert.Equal({2, 6, 7}, {Nforce, KPforce(1), KPforce(2)})
+            f.Button6.PerformClick()
+            Assert.Equal({6, 7, -2, -3}, {KPforce(1), KPforce(2), Force(1, 3), Force(2, 3)})
+            f.Button1.PerformClick()
+            g(1, 0).Value = "-1"
+            Clipboard.SetText("7")
+            g.CurrentCell = g(4, 0)
+            g.Focus()
+            PressCtrlV(f)
+            f.Button1.PerformClick()
+            Assert.Empty(a.Texts)
+        End Using
+        Application.OpenForms.OfType(Of AnIsoFDat4)().Single().Close()
+        Assert.Equal(2, Nspring)
+        Assert.Equal({3, 4}, {KPspring(1, 1), KPspring(2, 1)})
+        Assert.Equal(7.0F, Fspring(1, 1))
+    End Sub
+
     ''' <summary>A real Ctrl+V key press (xdotool) on the form, and the messages it leads to.</summary>
     Private Sub PressCtrlV(f As Form)
         Process.Start("xdotool", "windowfocus --sync " & f.Handle.ToInt64() & " key ctrl+v").WaitForExit()
