@@ -10,10 +10,13 @@ Public Class AnIsoFMenu
     End Sub
 
     ''' <summary>
-    ''' Opens recent file i in the same read mode as the load menu item, without calling
-    ''' DataStoreCheck first.
+    ''' Opens recent file i in the same read mode as the load menu item, after the same
+    ''' DataStoreCheck.
     ''' </summary>
     Private Sub UFileAOpen(ByVal i As Integer)
+        Dim KRes As Integer
+        Call DataStoreCheck(KRes)
+        If KRes = 7 Then Exit Sub
         Fm = UFileA(i)
         InOut = 0
         Dim FmData As New AnalDat6

@@ -104,6 +104,14 @@ Public Class DataFileTests
         Next
         UseFileAIn()
         Assert.Equal({"c", "g", "f", "e", "d", "b"}, UFileA.Skip(1))
+        ' With unsaved changes the menu item asks first, and No keeps the model.
+        Block(1, 1, 1)
+        KdataChange = 1
+        Using w As New AnIsoFMenu, a As New MsgAnswer(DialogResult.No)
+            w.UseFileA1.PerformClick()
+            Assert.Contains("保存されていません", a.Texts.Single())
+        End Using
+        Assert.Equal(20, Npoint)
     End Sub
 
     <Fact>

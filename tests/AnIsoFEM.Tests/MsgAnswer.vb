@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Answers the message boxes that a test's own call raises, so that nothing waits for a click.
 ''' Each box gets the next reply of the list (the last one repeats); its text is kept in Texts.
+''' A file dialog is cancelled.
 ''' Dispose when the call is done.
 ''' </summary>
 Public Class MsgAnswer
@@ -24,6 +25,8 @@ Public Class MsgAnswer
                 Texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 If Replies.Count > 0 Then Last = Replies.Dequeue()
                 f.DialogResult = Last
+            ElseIf f.GetType().Name = "DialogForm" AndAlso f.Visible Then
+                f.DialogResult = DialogResult.Cancel
             End If
         Next
     End Sub
