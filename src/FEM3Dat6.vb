@@ -305,12 +305,13 @@ Public Class FEM3Dat6
                 X15 = 0
                 Y15 = 0
                 For k = 1 To 8
-                    ' Corners (odd k) weigh 0.5 and midsides -0.25. The weights sum to 1, so for a
-                    ' straight-sided cell the result is the average of its corners.
+                    ' These are the shape function values at the cell centre (0,0): corners (odd k)
+                    ' -0.25 and midsides 0.5. The weights sum to 1, so for a straight-sided cell the
+                    ' result is the average of its corners.
                     If k Mod 2 = 0 Then
-                        H = -0.25
-                    Else
                         H = 0.5
+                    Else
+                        H = -0.25
                     End If
                     X15 = X15 + H * Xebuf(k)
                     Y15 = Y15 + H * Yebuf(k)
@@ -531,9 +532,10 @@ Public Class FEM3Dat6
         kh = 0
         ' Only the lengths of CA and CB are compared, relative to CA: 10 and 10.0005 differ by
         ' 0.00005 and pass. PosTrans uses CA as local x and CB as local y, so the mapped region
-        ' keeps its shape only when the two directions are perpendicular.
+        ' keeps its shape only when the two directions are perpendicular. A on C (every field 0,
+        ' say) leaves no length to compare with and is refused as well.
         Rx12 = Math.Abs(R12 - R13) / R12
-        If Rx12 > 0.0001 Then
+        If Rx12 > 0.0001 Or R12 = 0 Then
             MsgBox("点座標が正しく設定されていません！", , "設定エラー")
             kh = -1
             Exit Sub

@@ -234,6 +234,13 @@ Public Class GeometryTests
     Public Sub CircularLoadBecomesPointLoadsInsideTheModel()
         SoundModel()
         DirOpen = TempDir()
+        ' On first use every point is 0: refused, nothing added.
+        Using f As New FEM3Dat6, a As New MsgAnswer(DialogResult.OK)
+            f.Show()
+            f.Button1.PerformClick()
+            Assert.Contains("点座標", a.Texts.Single())
+        End Using
+        Assert.Equal(1, NforceA)
         Using f As New FEM3Dat6
             f.Show()
             Dim boxes = {f.TextBox1, f.TextBox2, f.TextBox3, f.TextBox4, f.TextBox5, f.TextBox6, f.TextBox7, f.TextBox8, f.TextBox9,
@@ -250,5 +257,7 @@ Public Class GeometryTests
         Assert.Equal(26, NforceA)
         Dim sum = NewLoads(1)
         Assert.Equal(10, sum(0), 3) : Assert.Equal(-100, sum(2), 3)
+        ' The first point is the centre of its curved cell, 0.3677 from C along CA.
+        Assert.Equal(1.3677, XFA(2), 3)
     End Sub
 End Class
