@@ -2,6 +2,9 @@ Imports System.Windows.Forms
 Imports System.IO
 
 Public Class AnalDat6
+    ' The thermal file's reader, kept here so that DfileIn2 can close it when reading fails.
+    Dim rFileKey As StreamReader
+
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -12,7 +15,6 @@ Public Class AnalDat6
     ''' </summary>
     Public Sub AnIsoThermFileInU(fxx As String, ByRef kh As Integer)
         kh = 0
-        Dim rFileKey As StreamReader
         rFileKey = New StreamReader(fxx)
         Dim sLine As String
         Dim arrDatum As String()
@@ -44,6 +46,8 @@ Public Class AnalDat6
             k = 20
         Else
             MsgBox("六面体要素以外は使用できません！", MsgBoxStyle.OkOnly, "データエラー")
+            ' The model in memory keeps its hexahedra.
+            KindElem = 0
             kh = -1
             rFileKey.Close()
             Exit Sub
@@ -166,20 +170,20 @@ Public Class AnalDat6
 
         FileName(Fm, fyu)
 
-        Dim iunt As Integer
         Dim ErrCom As Integer = 0
 
         Try
             AnIsoThermFileInU(Fm, ErrCom)
 
             ' The reader has already shown its own message here, so the generic read-error message
-            ' is not shown.
+            ' is not shown. KfileOK 0 keeps the refused file off the recent list.
             If ErrCom < 0 Then
+                KfileOK = 0
                 Exit Sub
             End If
 
         Catch ex As Exception
-            FileClose(iunt)
+            rFileKey?.Close()
             ErrCom = -1
         End Try
 
@@ -261,15 +265,18 @@ Public Class AnalDat6
                     DfileIn2()
             End Select
 
-            ' The file is added to the recent list only when it differs from the first entry.
-            If Fm <> UFileA(1) Then
-                UFileA(0) = Fm
-                UFileAddA()
-                KnewUFileA = 1
-            End If
+            ' A file that was refused or could not be read (KfileOK 0) is neither listed nor kept.
+            If KfileOK > 0 Then
+                ' The file is added to the recent list only when it differs from the first entry.
+                If Fm <> UFileA(1) Then
+                    UFileA(0) = Fm
+                    UFileAddA()
+                    KnewUFileA = 1
+                End If
 
-            Fy = ""
-            TmpFileOut()
+                Fy = ""
+                TmpFileOut()
+            End If
 
         End If
 

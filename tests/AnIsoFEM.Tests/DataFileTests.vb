@@ -83,6 +83,12 @@ Public Class DataFileTests
         Assert.Equal(20, NNelem(1, 20))
         Assert.Equal(3.0F, Zdata(20))
         Assert.Equal(1, EJoung.GetUpperBound(0))
+        ' Another element kind is refused and leaves the model's hexahedra.
+        File.WriteAllLines(f, {"プログラム名,AnIsoTherm", "要素の種類,1"})
+        Using form As New AnalDat6, a As New MsgAnswer(DialogResult.OK)
+            form.AnIsoThermFileInU(f, kh)
+        End Using
+        Assert.Equal({-1, 0}, {kh, KindElem})
         Dim fyu As String = ""
         FileName(f, fyu)
         Assert.Equal(Path.Combine(d, "therm"), fyu)
