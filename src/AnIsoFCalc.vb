@@ -216,7 +216,7 @@ Public Class AnIsoFCalc
     End Sub
 
     ''' <summary>
-    ''' D of material m: the inverse of the orthotropic compliance of DESIGN §2 (normal part by
+    ''' D of material m: the inverse of the orthotropic compliance (normal part by
     ''' cofactors, shear terms Gxy, Gyz, Gzx).
     ''' </summary>
     Private Sub DmatSet(m As Integer)
@@ -302,7 +302,7 @@ Public Class AnIsoFCalc
 
     ''' <summary>
     ''' Writes Fy = FileName(Fm) &amp; "R.dat" (or the name a dialog asks for when Fm is "", single
-    ''' mode only) in the layout of DESIGN §5, keeps it by TmpFileOut, and ends TextBox1 with the
+    ''' mode only) in the layout FEM3Post reads, keeps it by TmpFileOut, and ends TextBox1 with the
     ''' largest displacement and the largest von Mises stress.
     ''' </summary>
     Private Sub ResultOut(ByRef kres As Integer)
@@ -419,7 +419,7 @@ Public Class AnIsoFCalc
     End Sub
 
     ''' <summary>
-    ''' Springs of DESIGN §3: the stiffness added is -Cspring. Node 2 = 0: to the ground in each
+    ''' Springs: the stiffness added is -Cspring. Node 2 = 0: to the ground in each
     ''' axis, Fspring on node 1. Node 2 > 0: one axial spring along node 1 → node 2 (Cspring(i,1)),
     ''' Fspring(i,1) on node 1 along that line and on node 2 opposite.
     ''' </summary>

@@ -8,7 +8,7 @@ Public Class AnIsoFDat1
     Dim Npointb As Integer 'データ変更前の節点数
     Dim Nelemb As Integer 'データ変更前の要素数
     Dim Nmatb As Integer 'データ変更前の材料数
-    Dim NforceAb As Integer 'データ変更前の加速度荷重データ数
+    Dim NforceAb As Integer 'データ変更前の座標位置荷重データ数
 
     ''' <summary>
     ''' Grows the constraint-node arrays to NboundP. ReDim without Preserve clears them, so rows
@@ -112,7 +112,7 @@ Public Class AnIsoFDat1
     End Sub
 
     ''' <summary>
-    ''' Grows the acceleration-load arrays to NforceA, keeping rows 1..NforceAb. The old count is
+    ''' Grows the coordinate-load arrays to NforceA, keeping rows 1..NforceAb. The old count is
     ''' read from this form's field, not from AnIsoFCom.
     ''' </summary>
     Private Sub FADatSet()
@@ -359,7 +359,7 @@ Public Class AnIsoFDat1
         End If
 
         If AnIsoFCom.NforceA > NforceAb Then
-            Call FADatSet() '加速度荷重データ再設定
+            Call FADatSet() '座標位置荷重データ再設定
         End If
 
         If AnIsoFCom.Nsurf > AnIsoFCom.Nsurfb Then
@@ -388,7 +388,7 @@ Public Class AnIsoFDat1
         AnIsoFCom.NboundPb = AnIsoFCom.NboundP
         AnIsoFCom.NboundSb = AnIsoFCom.NboundS
         AnIsoFCom.Nforceb = AnIsoFCom.Nforce
-        NforceAb = AnIsoFCom.NforceA 'データ変更前の加速度荷重データ数
+        NforceAb = AnIsoFCom.NforceA 'データ変更前の座標位置荷重データ数
         AnIsoFCom.Nsurfb = AnIsoFCom.Nsurf
         AnIsoFCom.Nspringb = AnIsoFCom.Nspring
     End Sub

@@ -117,7 +117,6 @@ Public Class AnIsoFDat2
         If N < NboundP Then '負数のフラグ有りの場合
             Dim NrestT(NboundP) As Integer
             Dim JdirectT(NboundP, Ndim) As Integer
-            ' Displacements pass through Single while held here.
             Dim VdirectT(NboundP, Ndim) As Single
             For I = 1 To NboundP  '一時配列にコピー
                 NrestT(I) = NrestP(I)

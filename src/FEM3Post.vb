@@ -1,5 +1,5 @@
 ''' <summary>
-''' Post-processing of the result file Fy (DESIGN §5). KindPost picks the view: 1 contour of a
+''' Post-processing of the result file Fy. KindPost picks the view: 1 contour of a
 ''' chosen value, 2 deformed shape, 3 a copy of the file rounded to n significant digits, 4 the
 ''' largest and smallest of each value with its node.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The analysis of AnIsoFCalc (job 18), through CalcStart as the batch form calls it (the form not
+''' The analysis of AnIsoFCalc, through CalcStart as the batch form calls it (the form not
 ''' shown, KindBatch = 1, no box may show) and through the 計算開始 button.
 ''' </summary>
 Public Class AnalysisTests

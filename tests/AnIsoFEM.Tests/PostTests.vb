@@ -1,7 +1,7 @@
 Public Class PostTests
 
     ''' <summary>
-    ''' Writes a result file (DESIGN §5) for n nodes into folder d, value k (δX..ミーゼス) of node i
+    ''' Writes a result file (the layout of AnIsoFCalc.ResultOut) for n nodes into folder d, value k (δX..ミーゼス) of node i
     ''' being v(i, k).
     ''' </summary>
     Private Function WriteResult(d As String, n As Integer, v As Func(Of Integer, Integer, Double)) As String

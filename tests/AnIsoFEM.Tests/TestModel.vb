@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Builds models in AnIsoFCom for the tests: blocks of 20-node hexahedra in the node order of
-''' DESIGN §1, nodes shared between neighbouring elements.
+''' AnIsoFCom's Rnode, Snode, Tnode, nodes shared between neighbouring elements.
 ''' </summary>
 Public Module TestModel
 
