@@ -754,13 +754,13 @@ Public Class AnIsoFDat2
         Next I
 
         If N < Nsurf Then 'フラグ有りの場合
-            Dim I_j As Integer
+            Dim J As Integer
             Dim KPsurfT(Nsurf, 2) As Integer
             Dim PnormT(Nsurf) As Single
             For I = 1 To Nsurf  '一時配列にコピー
-                For I_j = 1 To 2
-                    KPsurfT(I, I_j) = KPsurf(I, I_j)
-                Next I_j
+                For J = 1 To 2
+                    KPsurfT(I, J) = KPsurf(I, J)
+                Next J
                 PnormT(I) = Pnorm(I)
             Next I
             ReDim KPsurf(N, 2)
@@ -769,9 +769,9 @@ Public Class AnIsoFDat2
             For I = 1 To Nsurf  '一時配列からコピー
                 If KPsurfT(I, 1) >= 0 Then
                     N = N + 1
-                    For I_j = 1 To 2
-                        KPsurf(N, I_j) = KPsurfT(I, I_j)
-                    Next I_j
+                    For J = 1 To 2
+                        KPsurf(N, J) = KPsurfT(I, J)
+                    Next J
                     Pnorm(N) = PnormT(I)
                 End If
             Next I
@@ -1390,7 +1390,6 @@ Public Class AnIsoFDat2
         Dim ERR1 As String = "データ入力が間違っています！"
         Dim KARI As Integer
         Dim ItemV As Integer
-        Dim K As String = ControlChars.CrLf
         Dim YZ As String '入力文字
         Dim I, J, LOOP1, NLOOP As Integer
         Dim WX As Single
@@ -1449,23 +1448,23 @@ Public Class AnIsoFDat2
         End If
 
         Mess1 = "次の３項目を入力します。"
-        Mess1 = Mess1 & K & "  1)コピー元の" & Message
-        Mess1 = Mess1 & K & "  2)コピー先の開始" & Message
-        Mess1 = Mess1 & K & "  3)コピー先の終了" & Message
-        Mess1 = Mess1 & K & "先ず、コピー元の" & Message & "を入力してください。"
-        Mess1 = Mess1 & K & "終了させる場合は、-1を入れてください。"
-        Mess1 = Mess1 & K
+        Mess1 = Mess1 & vbCrLf & "  1)コピー元の" & Message
+        Mess1 = Mess1 & vbCrLf & "  2)コピー先の開始" & Message
+        Mess1 = Mess1 & vbCrLf & "  3)コピー先の終了" & Message
+        Mess1 = Mess1 & vbCrLf & "先ず、コピー元の" & Message & "を入力してください。"
+        Mess1 = Mess1 & vbCrLf & "終了させる場合は、-1を入れてください。"
+        Mess1 = Mess1 & vbCrLf
         Mess2 = "データをコピーしました。"
-        Mess2 = Mess2 & K
+        Mess2 = Mess2 & vbCrLf
 
         NLOOP = 0
         Do
             If NLOOP = 0 Then
-                Mess0 = Mess1 & K 'メッセージのセット
+                Mess0 = Mess1 & vbCrLf 'メッセージのセット
             Else
                 Mess0 = Mess2 & Mess1
             End If
-            Mess0 = Mess0 & K
+            Mess0 = Mess0 & vbCrLf
             'コピー元の入力
             Try
                 YZ = InputBox(Mess0, "一括コピー")

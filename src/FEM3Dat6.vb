@@ -36,7 +36,7 @@ Public Class FEM3Dat6
         ' 出力 :    area=要素の面積
         '
         Dim i As Integer, j As Integer, KG As Integer
-        Dim DJobian As Single, DJ As Single, Gsi As Single, [Get] As Single
+        Dim DJacobian As Single, DJ As Single, Gsi As Single, Eta As Single
         Dim Sbuf(8) As Single, Dsbuf(8) As Single, Dtbuf(8) As Single
         '
         area = 0
@@ -47,13 +47,13 @@ Public Class FEM3Dat6
         For i = 1 To Ngaus
             Gsi = PosGaus(i)
             For j = 1 To Ngaus
-                [Get] = PosGaus(j)
+                Eta = PosGaus(j)
                 KG = KG + 1
                 '  ***  形状関数Ｎｉ(s,t)の値を求める  ***
-                ShapeFunc2DL(Gsi, [Get], Dsbuf, Sbuf, Dtbuf)
+                ShapeFunc2DL(Gsi, Eta, Sbuf, Dsbuf, Dtbuf)
                 '  ***   ガウスの積分点でのヤコビアンを求める  ***
-                JacobElem2DL(KG, DJobian, xebuf, yebuf, Sbuf, Dtbuf)
-                DJ = DJobian * WeightG(i) * WeightG(j)
+                JacobElem2DL(KG, DJacobian, xebuf, yebuf, Dsbuf, Dtbuf)
+                DJ = DJacobian * WeightG(i) * WeightG(j)
                 area = area + DJ
             Next j
         Next i
@@ -72,13 +72,13 @@ Public Class FEM3Dat6
 
     Private Sub Debug1(dj As Single, xeb() As Single, yeb() As Single)
         Dim i As Integer
-        Dim cDir As String, mess As String, sBuf As String
+        Dim cFile As String, mess As String, sBuf As String
         '
         'ログファイル名の作成設定
-        cDir = DirOpen & "\FEM3Dat6debug1.dat"
+        cFile = DirOpen & "\FEM3Dat6debug1.dat"
         '
         '「新しいテキスト」を書き込む。
-        Dim sw As New System.IO.StreamWriter(cDir)
+        Dim sw As New System.IO.StreamWriter(cFile)
         '
         '書き込むテキストを作成する。
         mess = "区分面積,  " & Str(dj)
@@ -105,13 +105,13 @@ Public Class FEM3Dat6
     ''' </summary>
     Private Sub Debug2()
         Dim i As Integer
-        Dim cDir As String, mess As String, sBuf As String
+        Dim cFile As String, mess As String, sBuf As String
         '
         'ログファイル名の作成設定
-        cDir = DirOpen & "\FEM3Dat6debug2.dat"
+        cFile = DirOpen & "\FEM3Dat6debug2.dat"
         '
         '「新しいテキスト」を書き込む。
-        Dim sw As New System.IO.StreamWriter(cDir)
+        Dim sw As New System.IO.StreamWriter(cFile)
         '
         '書き込むテキストを作成する。
         mess = "全体座標値（No.、X、Y、Z）"
@@ -629,11 +629,11 @@ Public Class FEM3Dat6
             Exit Sub
         End If
         '荷重座標位置設定の終了
-        Dim resul As MsgBoxResult
+        Dim result As MsgBoxResult
         ' FADatSet2 changes only the in-memory load arrays. The form closes whether or not loads
         ' were added.
-        resul = MsgBox("新しい座標値荷重を入力データに追加しますか？", MsgBoxStyle.YesNo, "計算終了確認")
-        If resul = MsgBoxResult.Yes Then
+        result = MsgBox("新しい座標値荷重を入力データに追加しますか？", MsgBoxStyle.YesNo, "計算終了確認")
+        If result = MsgBoxResult.Yes Then
             '入力データ更新
             Call FADatSet2()
             MsgBox("新しい座標値荷重を入力データに追加しました。" & Cr & "入力データファイルへの保存が必要です!", , "矩形分布荷重の換算処理終了")
