@@ -95,20 +95,17 @@ Public Class AnIsoFDat2
     Private Sub BDatStore()
         '節点固定ステージのデータの格納
         Dim I, J, K, IP, N As Integer
-        Dim LocalVal As Double
 
         'データのコピー
         N = 0
         For I = 1 To NboundP
             IP = I - 1
-            LocalVal = Val(Dtx.Rows(IP).Item(1))
             ' CInt rounds halves to even, so 2.5 typed in the grid is stored as 2.
-            NrestP(I) = CInt(LocalVal)
+            NrestP(I) = CInt(Val(Dtx.Rows(IP).Item(1)))
             If NrestP(I) >= 0 Then N = N + 1
             For J = 1 To Ndim
                 K = 2 * J
-                LocalVal = Val(Dtx.Rows(IP).Item(K))
-                JdirectP(I, J) = CInt(LocalVal)
+                JdirectP(I, J) = CInt(Val(Dtx.Rows(IP).Item(K)))
                 VdirectP(I, J) = Val(Dtx.Rows(IP).Item(K + 1))
             Next J
         Next I
@@ -212,21 +209,17 @@ Public Class AnIsoFDat2
     Private Sub BSDatStore()
         '面拘束データの格納
         Dim I, J, K, IP, N As Integer
-        Dim LocalVal As Double
 
         N = 0
         For I = 1 To NboundS
             'データバッファへのコピー
             IP = I - 1
-            LocalVal = Val(Dtx.Rows(IP).Item(1))
-            KBsurf(I, 1) = CInt(LocalVal)
-            LocalVal = Val(Dtx.Rows(IP).Item(2))
-            KBsurf(I, 2) = CInt(LocalVal)
+            KBsurf(I, 1) = CInt(Val(Dtx.Rows(IP).Item(1)))
+            KBsurf(I, 2) = CInt(Val(Dtx.Rows(IP).Item(2)))
             If KBsurf(I, 1) >= 0 Then N = N + 1
             For J = 1 To Ndim
                 K = 2 * J + 1
-                LocalVal = Val(Dtx.Rows(IP).Item(K))
-                JdirectS(I, J) = CInt(LocalVal)
+                JdirectS(I, J) = CInt(Val(Dtx.Rows(IP).Item(K)))
                 VdirectS(I, J) = Val(Dtx.Rows(IP).Item(K + 1))
             Next J
         Next I
@@ -461,18 +454,15 @@ Public Class AnIsoFDat2
     Private Sub EDatStore()
         '材料・要素データの格納
         Dim I, J, IP, ITEMX As Integer
-        Dim LocalVal As Double
 
         If KindElem = 0 Then ITEMX = 20
 
         '材料・要素データの格納
         For I = 1 To Nelem
             IP = I - 1
-            LocalVal = Val(Dtx.Rows(IP).Item(1))
-            NumMat(I) = CInt(LocalVal)
+            NumMat(I) = CInt(Val(Dtx.Rows(IP).Item(1)))
             For J = 1 To ITEMX
-                LocalVal = Val(Dtx.Rows(IP).Item(J + 1))
-                NNelem(I, J) = CInt(LocalVal)
+                NNelem(I, J) = CInt(Val(Dtx.Rows(IP).Item(J + 1)))
             Next
         Next I
 
@@ -621,18 +611,15 @@ Public Class AnIsoFDat2
     Private Sub FDatStore()
         '外力データのセット
         Dim I, J, IP, N As Integer
-        Dim LocalVal As Double
 
         N = 0
         For I = 1 To Nforce
             'データバッファへのコピー
             IP = I - 1
-            LocalVal = Val(Dtx.Rows.Item(IP).Item(1))
-            KPforce(I) = CInt(LocalVal)
+            KPforce(I) = CInt(Val(Dtx.Rows.Item(IP).Item(1)))
             If KPforce(I) >= 0 Then N = N + 1
             For J = 1 To Ndim
-                LocalVal = Val(Dtx.Rows.Item(IP).Item(J + 1))
-                Force(I, J) = LocalVal
+                Force(I, J) = Val(Dtx.Rows.Item(IP).Item(J + 1))
             Next J
         Next I
 

@@ -229,9 +229,7 @@ Public Class AnIsoFDat4
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim d As DataObject
-        d = DataGrid1.GetClipboardContent()
-        Clipboard.SetDataObject(d)
+        Clipboard.SetDataObject(DataGrid1.GetClipboardContent())
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click

@@ -216,13 +216,11 @@ Public Class AnalDat6
     End Sub
 
     Private Sub AnalDat6_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim fxx As String
         If Fm = "" Then TmpFileIn()
         KfileOK = 0
 
         If InOut = 0 Or InOut = 2 Then
-            fxx = "すべてのファイル(*.*)|*.*|データファイル(*.dat)|*.dat"
-            OpenFileDialog1.Filter = fxx
+            OpenFileDialog1.Filter = "すべてのファイル(*.*)|*.*|データファイル(*.dat)|*.dat"
             OpenFileDialog1.FilterIndex = 2
             OpenFileDialog1.FileName = Fm
             OpenFileDialog1.ShowDialog()
@@ -241,8 +239,7 @@ Public Class AnalDat6
                 End Try
             End If
         Else
-            fxx = "すべてのファイル(*.*)|*.*|データファイル(*.dat)|*.dat"
-            SaveFileDialog1.Filter = fxx
+            SaveFileDialog1.Filter = "すべてのファイル(*.*)|*.*|データファイル(*.dat)|*.dat"
             SaveFileDialog1.FilterIndex = 2
             SaveFileDialog1.FileName = Fm
             SaveFileDialog1.CreatePrompt = True

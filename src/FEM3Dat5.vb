@@ -152,7 +152,7 @@ Public Class FEM3Dat5
     Private Sub PlaneCheck(ByRef kh As Integer)
         '外郭面にない座標位置荷重の選択
         Dim i, j As Integer
-        Dim Xdat, Ydat, Zdat, Xpos, Ypos, Zpos As Single
+        Dim Xdat, Ydat, Zdat As Single
         ReDim KdrawElem(Nelem)
         kh = 0
         '描画面座標設定
@@ -169,10 +169,7 @@ Public Class FEM3Dat5
         ' Stops at the first grid point outside every element. ElemFA leaving j at 0 means that no
         ' element holds the point.
         For i = 1 To Nfp
-            Xpos = Xfp(i)
-            Ypos = Yfp(i)
-            Zpos = Zfp(i)
-            ElemFA(j, Xdat, Ydat, Zdat, Xpos, Ypos, Zpos)
+            ElemFA(j, Xdat, Ydat, Zdat, Xfp(i), Yfp(i), Zfp(i))
             If j = 0 Then
                 MsgBox("座標位置荷重の座標が構造外にあります！", , "データエラー")
                 kh = -1

@@ -193,7 +193,7 @@ Public Class FEM3Dat6
         '=============================================================
         '*** 要素Ｋ４およびＫ８の 局所偏微係数Ｎ(s,t)とガウス点ごと Jacobiアン ***
         '=============================================================
-        Dim i As Integer, mess As String
+        Dim i As Integer
         Dim DJ_1 As Single, DJ_2 As Single, DJ_3 As Single, DJ_4 As Single
         '   入力　：kg=> ガウス点番号
         '           xeb,yeb()=>要素の節点座標
@@ -216,8 +216,7 @@ Public Class FEM3Dat6
         ' nodes first, because End then stops the whole program.
         If dj <= 0 Then
             Call Debug1(dj, xeb, yeb)
-            mess = "計算実行エラー"
-            MsgBox("分割区分の（ガウス点" + LTrim(Str(kg)) + "）でヤコビアン面積が負か０になりました。", , mess)
+            MsgBox("分割区分の（ガウス点" + LTrim(Str(kg)) + "）でヤコビアン面積が負か０になりました。", , "計算実行エラー")
             End
         End If
     End Sub
@@ -359,7 +358,6 @@ Public Class FEM3Dat6
     End Sub
     Private Sub PlaneCheck(ByRef kh As Integer)
         Dim i As Integer, ke As Integer, rx As Single, ry As Single, rz As Single
-        Dim x As Single, y As Single, z As Single
         ' *** 構造外形要素チェック
         ReDim KdrawElem(Nelem)  '要素表示座標点フラグ
         kh = 0
@@ -373,8 +371,7 @@ Public Class FEM3Dat6
         CRed = 0.2
         ' *** 荷重座標点のチェック
         For i = 1 To Nfp
-            x = Xfp(i) : y = Yfp(i) : z = Zfp(i)
-            Call ElemFA(ke, rx, ry, rz, x, y, z)
+            Call ElemFA(ke, rx, ry, rz, Xfp(i), Yfp(i), Zfp(i))
             ' A ke of 0 is treated as a point outside the structure. The first such point rejects
             ' the whole set, and nothing is appended.
             If ke = 0 Then
