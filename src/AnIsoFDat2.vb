@@ -35,7 +35,7 @@ Public Class AnIsoFDat2
     Private Sub BDatDisp()
         '節点固定ステージの表示（支配変数がゼロか強制変位あり）
         '2次元・3次元データの入力
-        Dim I, J, K, KBASE As Integer
+        Dim I, J, KBASE As Integer
         Dim Dt As New System.Data.DataTable
         Dim StrMei As String = ""
         Dim StrMei2 As String = ""
@@ -151,7 +151,7 @@ Public Class AnIsoFDat2
     Private Sub BSDatDisp()
         '面拘束データ表示サブルーチン
 
-        Dim I, J, K, KBASE As Integer
+        Dim I, J, KBASE As Integer
         Dim Dt As New System.Data.DataTable
         Dim StrMei As String = ""
         Dim StrMei2 As String = ""
@@ -295,7 +295,7 @@ Public Class AnIsoFDat2
             Exit Sub
         End If
 
-        Dim I, J, IP, IX, N, JX As Integer
+        Dim I, J, IP, N, JX As Integer
         Dim NodeMAX As Integer
         Dim ItemX As Integer
         ' Only KindElem 0 sets 20 node columns. For any other value NodeMAX stays 0, and only
@@ -1062,7 +1062,7 @@ Public Class AnIsoFDat2
 
     Private Sub PDatDisp()
         '節点座標の設定
-        Dim I, J As Integer
+        Dim I As Integer
         Dim Dt As New System.Data.DataTable
         Dim dr As System.Data.DataRow
 

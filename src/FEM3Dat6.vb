@@ -224,7 +224,7 @@ Public Class FEM3Dat6
         Dim KP As Integer, i As Integer, j As Integer, k As Integer, Ks As Integer
         Dim Area As Single, Asum As Single, Dlen As Single
         Dim SL As Single, St As Single, SR As Single, TL As Single, Tt As Single, TR As Single
-        Dim Srr As Single, Stt As Single, X15 As Single, Y15 As Single, H As Single
+        Dim Srr As Single, Stt As Single, Xcen As Single, Ycen As Single, H As Single
         Dim Xebuf(8) As Single, Yebuf(8) As Single
         Dim CXbuf As Single, CYbuf As Single
         '
@@ -301,8 +301,8 @@ Public Class FEM3Dat6
                     Yebuf(k) = CYbuf
                 Next k
                 ' *** 小区分の中心点の全体XY座標を求める
-                X15 = 0
-                Y15 = 0
+                Xcen = 0
+                Ycen = 0
                 For k = 1 To 8
                     ' These are the shape function values at the cell centre (0,0): corners (odd k)
                     ' -0.25 and midsides 0.5. The weights sum to 1, so for a straight-sided cell the
@@ -312,13 +312,13 @@ Public Class FEM3Dat6
                     Else
                         H = -0.25
                     End If
-                    X15 = X15 + H * Xebuf(k)
-                    Y15 = Y15 + H * Yebuf(k)
+                    Xcen = Xcen + H * Xebuf(k)
+                    Ycen = Ycen + H * Yebuf(k)
                 Next k
                 '
                 KP = KP + 1
-                XPL(KP) = X15
-                YPL(KP) = Y15
+                XPL(KP) = Xcen
+                YPL(KP) = Ycen
                 ' *** 要素の面積を求める
                 Call AreaCalcPL(Area, Xebuf, Yebuf)
                 Aratio(KP) = Area
